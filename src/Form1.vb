@@ -12,7 +12,7 @@ Public Class Form1
     Dim KCDKeyStr As String '正确的CDkey（序列号）
     Dim KeyStr As String '机器码
     Dim LianXi As String '联系方式
-    Dim ZhuCeBool As Boolean '检测是否注册。true 已注册。false 未注册
+    Friend ZhuCeBool As Boolean '检测是否注册。true 已注册。false 未注册
     Dim JSQInt As Integer '计数器。达到5时显示注册框。
 
     Public Sub New()
@@ -456,6 +456,10 @@ Public Class Form1
             pPoint.Offset(Me.oPointClicked.X * -1, Me.oPointClicked.Y * -1)
             Me.Location = pPoint
         End If
+    End Sub
+    Private Sub Form1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        Me.bFormDragging = True
+        Me.oPointClicked = New Point(e.X, e.Y)
     End Sub
     Private Sub Form1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
         Me.bFormDragging = False

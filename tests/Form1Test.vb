@@ -1,0 +1,53 @@
+Imports System.Reflection
+
+Public Class Form1Test
+
+    <Fact>
+    Public Sub StartShowsTrialMachineCodeAndScreens()
+        FreshDatabase()
+        Dim f As Form1 = Start()
+        Assert.EndsWith("-试用版", f.Label8.Text)
+        Assert.Equal(17, f.TKey.Text.Length)
+        Assert.Equal("当前屏幕", f.ComboBox1.Items(0))
+        Assert.Equal(Screen.AllScreens.Length + 1, f.ComboBox1.Items.Count)
+        Assert.True(f.Button3.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub WrongSerialIsRefusedAndNotStored()
+        FreshDatabase()
+        Dim f As Form1 = Start()
+        f.Button3.PerformClick()
+        Assert.True(f.Panel2.Visible)
+        f.TCDKey.Text = "00-00-00-00-00-00"
+        Answer()
+        f.BKey.PerformClick()
+        Assert.Contains(Messages, Function(m) m.Contains("序列号有误"))
+        Assert.IsType(Of DBNull)(Scalar("select Q19 from qnbase where Q0=1"))
+        Assert.EndsWith("-试用版", f.Label8.Text)
+    End Sub
+
+    <Fact>
+    Public Sub SerialEncodingRoundTrips()
+        FreshDatabase()
+        Dim f As New Form1
+        Assert.Equal("65_66", f.JiaMi("AB"))
+        Assert.Equal("3F-A2-试", f.JieMi(f.JiaMi("3F-A2-试")))
+        Assert.Equal("", f.JieMi("300_1"))
+    End Sub
+
+    <Fact>
+    Public Sub DraggingTheWindowMovesIt()
+        FreshDatabase()
+        Dim f As Form1 = Start()
+        Dim at As Point = f.Location
+        Dim raise = Sub(name As String, x As Integer)
+                        GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New MouseEventArgs(MouseButtons.Left, 1, x, 5, 0)})
+                    End Sub
+        raise("OnMouseDown", 10)
+        raise("OnMouseMove", 60)
+        raise("OnMouseUp", 60)
+        Assert.Equal(at.X + 50, f.Location.X)
+        Assert.Equal(at.Y, f.Location.Y)
+    End Sub
+End Class
