@@ -7,7 +7,7 @@ Partial Public Class Form2
     ''' column for that control. An exception outside the Try blocks leaves this method before
     ''' isFirstPostBack is set back to True.
     ''' </summary>
-    Private Sub Form2_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Form2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ShowJX()
         ShowEgg()
         shuru()
