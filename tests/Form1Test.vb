@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Public Class Form1Test
 
     <Fact>
@@ -41,12 +39,9 @@ Public Class Form1Test
         FreshDatabase()
         Dim f As Form1 = Start()
         Dim at As Point = f.Location
-        Dim raise = Sub(name As String, x As Integer)
-                        GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New MouseEventArgs(MouseButtons.Left, 1, x, 5, 0)})
-                    End Sub
-        raise("OnMouseDown", 10)
-        raise("OnMouseMove", 60)
-        raise("OnMouseUp", 60)
+        Raise(f, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, 5, 0))
+        Raise(f, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 60, 5, 0))
+        Raise(f, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 60, 5, 0))
         Assert.Equal(at.X + 50, f.Location.X)
         Assert.Equal(at.Y, f.Location.Y)
     End Sub

@@ -1,19 +1,7 @@
 Imports System.IO
-Imports System.Reflection
 
 ''' <summary>Form2's prize and egg rows, the input-field rows SR1 … SR5 and the batch import of prizes.</summary>
 Public Class Form2RowsTest
-
-    ''' <summary>Logs in from Form1's settings tile as a user does and returns the settings screen.</summary>
-    Private Function SheZhi(ByVal f As Form1) As Form2
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.Pa, {EventArgs.Empty})
-        Pump()
-        Dim f4 As Form4 = Application.OpenForms.OfType(Of Form4).First()
-        f4.TMiMa.Text = "123456"
-        f4.BQueDing.PerformClick()
-        Pump()
-        Return Application.OpenForms.OfType(Of Form2).First()
-    End Function
 
     ''' <summary>Answers the next file dialog by typing the path into its file name box and pressing Open.</summary>
     Private Sub AnswerFile(ByVal lujing As String)

@@ -1,17 +1,4 @@
-Imports System.Reflection
-
 Public Class Form2SettingsTest
-
-    ''' <summary>Opens the settings screen as a user does: Form1's tile Pa, then Form4's login.</summary>
-    Private Function Oeffne(ByVal f As Form1) As Form2
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.Pa, {EventArgs.Empty})
-        Pump()
-        Dim f4 As Form4 = Application.OpenForms.OfType(Of Form4).First()
-        f4.TMiMa.Text = "123456"
-        f4.BQueDing.PerformClick()
-        Pump()
-        Return Application.OpenForms.OfType(Of Form2).First()
-    End Function
 
     Private Function Q(ByVal col As String) As Object
         Return Scalar("select " & col & " from qnbase where Q0=1")
@@ -22,7 +9,7 @@ Public Class Form2SettingsTest
         FreshDatabase()
         Dim f As Form1 = Start()
         Scalar("update qnbase set Q14='7', Q20='抽奖标题', Q13='0', Q16='按概率出奖', Q144='剩余' where Q0=1")
-        Dim f2 As Form2 = Oeffne(f)
+        Dim f2 As Form2 = SheZhi(f)
         Assert.Equal("7", f2.T14.Text)
         Assert.Equal("抽奖标题", f2.T20.Text)
         Assert.True(f2.T13.Checked)
@@ -37,7 +24,7 @@ Public Class Form2SettingsTest
     Public Sub SettingsAreSavedInTheirColumnsAndSurviveReopening()
         FreshDatabase()
         Dim f As Form1 = Start()
-        Dim f2 As Form2 = Oeffne(f)
+        Dim f2 As Form2 = SheZhi(f)
         f2.T14.Text = "3.6"
         f2.T15.Text = "abc"
         f2.T20.Text = "新标题"
@@ -49,10 +36,10 @@ Public Class Form2SettingsTest
         Assert.True(f2.T42.Enabled)
         f2.T22.Checked = False
         Assert.Equal("1", Q("Q22"))
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f2.GuanBi, {EventArgs.Empty})
+        Raise(f2.GuanBi, "OnClick")
         Pump()
         Assert.Empty(Application.OpenForms.OfType(Of Form2))
-        f2 = Oeffne(f)
+        f2 = SheZhi(f)
         Assert.Equal({"4", "新标题", "剩余"}, {f2.T14.Text, f2.T20.Text, f2.T144.Text})
         Assert.False(f2.T22.Checked)
     End Sub
@@ -60,7 +47,7 @@ Public Class Form2SettingsTest
     <Fact>
     Public Sub HotkeyIsSavedForTheChosenPrize()
         FreshDatabase()
-        Dim f2 As Form2 = Oeffne(Start())
+        Dim f2 As Form2 = SheZhi(Start())
         f2.Panel3.Visible = True
         f2.ComboBox1.SelectedIndex = 2
         f2.ComboBox2.SelectedItem = "b"
@@ -72,7 +59,7 @@ Public Class Form2SettingsTest
     <Fact>
     Public Sub T16SwitchesThePrizeRows()
         FreshDatabase()
-        Dim f2 As Form2 = Oeffne(Start())
+        Dim f2 As Form2 = SheZhi(Start())
         Dim jx4 As Control = f2.Panel1.Controls("JX4_1")
         Assert.False(jx4.Enabled)
         f2.T16.SelectedItem = "按概率出奖"

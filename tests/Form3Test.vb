@@ -1,38 +1,4 @@
-Imports System.Reflection
-
 Public Class Form3Test
-
-    ''' <summary>Raises a control's event as the mouse or keyboard does, e.g. "OnClick".</summary>
-    Private Sub Raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
-        GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
-        Pump(20)
-    End Sub
-
-    ''' <summary>Opens the draw screen through Form1's tile and presses Enter, as a new run after the given setup.</summary>
-    Private Function KaiPing(ByVal ParamArray sql() As String) As Form3
-        FreshDatabase()
-        GetType(Form3).GetField("ZaCiShu", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, 0)
-        Start()
-        For Each s As String In sql
-            Scalar(s)
-        Next
-        Return ZaiKai()
-    End Function
-
-    Private Function ZaiKai() As Form3
-        Raise(Application.OpenForms.OfType(Of Form1).First().Pb, "OnClick", EventArgs.Empty)
-        Dim f3 As Form3 = Application.OpenForms.OfType(Of Form3).First()
-        Raise(f3, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-        Return f3
-    End Function
-
-    Private Function Dan(ByVal f3 As Form3, ByVal i As Integer) As PictureBox
-        Return f3.Controls.OfType(Of PictureBox).Where(Function(p) p.Name.StartsWith("Dan_")).OrderBy(Function(p) p.Left).ElementAt(i)
-    End Function
-
-    Private Sub Za(ByVal f3 As Form3, ByVal i As Integer)
-        Raise(Dan(f3, i), "OnClick", EventArgs.Empty)
-    End Sub
 
     Private Function JiLu() As Long
         Return Scalar("select count(*) from zhongjiang")

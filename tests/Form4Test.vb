@@ -2,23 +2,6 @@ Imports System.Reflection
 
 Public Class Form4Test
 
-    ''' <summary>Clicks a tile or label of Form1 as the mouse does, through its Click event.</summary>
-    Private Sub Klick(ByVal c As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-        Pump()
-    End Sub
-
-    Private Function Offen(Of T As Form)() As T
-        Return Application.OpenForms.OfType(Of T).FirstOrDefault()
-    End Function
-
-    Private Sub DengLu(ByVal tile As Control, ByVal mima As String)
-        Klick(tile)
-        Offen(Of Form4).TMiMa.Text = mima
-        Offen(Of Form4).BQueDing.PerformClick()
-        Pump()
-    End Sub
-
     <Fact>
     Public Sub RightPasswordOpensSettings()
         FreshDatabase()
@@ -46,7 +29,7 @@ Public Class Form4Test
         Dim f As Form1 = Start()
         Scalar("insert into zhongjiang (Q1,Q2,Q3,Q4) values ('2024/5/1 10:00:00','金蛋1','一等奖','张三')")
         Scalar("insert into zhongjiang (Q1,Q2,Q3,Q4) values ('2024/5/1 10:05:00','金蛋3','二等奖','李四')")
-        Klick(f.Pd)
+        Raise(f.Pd, "OnClick")
         Dim f4 As Form4 = Offen(Of Form4)()
         f4.TMiMa.Text = "123456"
         ' Enter in the password box reaches the form as a dialog key.
@@ -65,7 +48,7 @@ Public Class Form4Test
         FreshDatabase()
         Dim f As Form1 = Start()
         Answer()
-        Klick(f.Pc)
+        Raise(f.Pc, "OnClick")
         Dim f7 As Form7 = Offen(Of Form7)()
         f7.TJiu.Text = "123456"
         f7.TXin1.Text = "abc"
@@ -83,7 +66,7 @@ Public Class Form4Test
         FreshDatabase()
         Dim f As Form1 = Start()
         Answer()
-        Klick(f.Pc)
+        Raise(f.Pc, "OnClick")
         Dim f7 As Form7 = Offen(Of Form7)()
         For Each t In {({"12345", "abc", "abc"}), ({"123456", "", ""}), ({"123456", "abc", "abd"})}
             f7.TJiu.Text = t(0)
@@ -99,7 +82,7 @@ Public Class Form4Test
     Public Sub ContactLineShowsSupportDetails()
         FreshDatabase()
         Dim f As Form1 = Start()
-        Klick(f.Label1)
+        Raise(f.Label1, "OnClick")
         Dim f8 As Form8 = Offen(Of Form8)()
         Assert.Contains("手机号也是微信号", f8.LLianXi.Text)
         Assert.Equal("网站：www.eggsoft.example", f8.LWangZhan.Text)

@@ -1,30 +1,9 @@
-Imports System.Reflection
-
 Public Class Form9Test
 
-    ''' <summary>A fresh run with the given setup; the draw screen opened by Form1's tile, smashing open (Enter).</summary>
+    ''' <summary>A new run that asks participants for data (Q27 = '0') and shows no tip box, the draw screen open.</summary>
     Private Function KaiPing(ByVal ParamArray sql() As String) As Form3
-        FreshDatabase()
-        GetType(Form3).GetField("ZaCiShu", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, 0)
-        Dim f As Form1 = Start()
-        Scalar("update qnbase set Q27='0', Q34='1' where Q0=1")
-        For Each s As String In sql
-            Scalar(s)
-        Next
-        Raise(f.Pb, "OnClick", EventArgs.Empty)
-        Dim f3 As Form3 = Application.OpenForms.OfType(Of Form3).First()
-        Raise(f3, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-        Return f3
+        Return Harness.KaiPing({"update qnbase set Q27='0', Q34='1' where Q0=1"}.Concat(sql).ToArray())
     End Function
-
-    Private Sub Raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
-        GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
-        Pump(20)
-    End Sub
-
-    Private Sub Za(ByVal f3 As Form3, ByVal i As Integer)
-        Raise(f3.Controls.OfType(Of PictureBox).Where(Function(p) p.Name.StartsWith("Dan_")).OrderBy(Function(p) p.Left).ElementAt(i), "OnClick", EventArgs.Empty)
-    End Sub
 
     ''' <summary>Types the values into Form9's boxes from the top down and presses its confirm button.</summary>
     Private Sub TianXie(ByVal f9 As Form9, ByVal ParamArray zhi() As String)

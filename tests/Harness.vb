@@ -14,7 +14,11 @@ Public Module Harness
     Private WithEvents Daan As New Timer With {.Interval = 100}
     Private AnNiu As String
 
-    ''' <summary>Closes every form of the last test and deletes the database, so the program creates it anew.</summary>
+    ''' <summary>
+    ''' Each test is a new run of the program: the forms of the last test are closed, the run's count of smashed eggs
+    ''' starts again (the trial's three smashes are per run) and the database is deleted, so the program creates it
+    ''' anew.
+    ''' </summary>
     Sub FreshDatabase()
         Daan.Stop()
         Messages.Clear()
@@ -26,6 +30,7 @@ Public Module Harness
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Dispose()
         Next
+        GetType(Form3).GetField("ZaCiShu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, 0)
         File.Delete(Ku)
     End Sub
 
@@ -44,6 +49,59 @@ Public Module Harness
             Return cmd.ExecuteScalar()
         End Using
     End Function
+
+    ''' <summary>Raises a control's event as the mouse or keyboard does, e.g. "OnClick", and lets it run.</summary>
+    Sub Raise(ByVal c As Control, ByVal name As String, Optional ByVal e As EventArgs = Nothing)
+        GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {If(e, EventArgs.Empty)})
+        Pump(20)
+    End Sub
+
+    ''' <summary>The open form of this type, or Nothing.</summary>
+    Function Offen(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T).FirstOrDefault()
+    End Function
+
+    ''' <summary>Clicks a tile of Form1 and logs in on the Form4 it opens.</summary>
+    Sub DengLu(ByVal tile As Control, ByVal mima As String)
+        Raise(tile, "OnClick")
+        Offen(Of Form4).TMiMa.Text = mima
+        Offen(Of Form4).BQueDing.PerformClick()
+        Pump()
+    End Sub
+
+    ''' <summary>Opens the settings screen as a user does: Form1's tile Pa, then the login with the first password.</summary>
+    Function SheZhi(ByVal f As Form1) As Form2
+        DengLu(f.Pa, "123456")
+        Return Offen(Of Form2)()
+    End Function
+
+    ''' <summary>A new run after the given setup: the draw screen opened by Form1's tile, smashing opened with Enter.</summary>
+    Function KaiPing(ByVal ParamArray sql() As String) As Form3
+        FreshDatabase()
+        Start()
+        For Each s As String In sql
+            Scalar(s)
+        Next
+        Return ZaiKai()
+    End Function
+
+    ''' <summary>Opens the draw screen through Form1's tile and presses Enter.</summary>
+    Function ZaiKai() As Form3
+        Raise(Offen(Of Form1).Pb, "OnClick")
+        Dim f3 As Form3 = Offen(Of Form3)()
+        Raise(f3, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Return f3
+    End Function
+
+    ''' <summary>The i-th egg from the left on the draw screen.</summary>
+    Function Dan(ByVal f3 As Form3, ByVal i As Integer) As PictureBox
+        Return f3.Controls.OfType(Of PictureBox).Where(Function(p) p.Name.StartsWith("Dan_")).OrderBy(Function(p) p.Left).ElementAt(i)
+    End Function
+
+    ''' <summary>Clicks the i-th egg from the left.</summary>
+    Sub Za(ByVal f3 As Form3, ByVal i As Integer)
+        Raise(Dan(f3, i), "OnClick")
+    End Sub
 
     ''' <summary>Lets the user interface run for a while.</summary>
     Sub Pump(Optional ByVal ms As Integer = 200)
