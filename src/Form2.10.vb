@@ -134,23 +134,13 @@ Partial Public Class Form2
             OpenFileDialog1.FileName = ""
             OpenFileDialog1.Filter = "All Image Files|*.bmp;*.gif;*.jpeg;*.jpg;*.png"
             OpenFileDialog1.ShowDialog()
-            Dim strApp As String = Application.StartupPath
-            Dim tsName As String = OpenFileDialog1.FileName
-            If tsName <> "" Then
-                If Strings.Left(tsName, Len(strApp)) = strApp Then
-                    tsName = Strings.Right(Replace(tsName, strApp, ""), Len(Replace(tsName, strApp, "")) - 1)
-                Else
-                    Pzz = GetMinPic1(Image.FromFile(OpenFileDialog1.FileName))
-                    Pzz.Save(strApp & "/images/" & Path.GetFileName(OpenFileDialog1.FileName))
-                    Pzz = Nothing
-                    tsName = "images/" & Path.GetFileName(OpenFileDialog1.FileName)
-                End If
+            If OpenFileDialog1.FileName <> "" Then
+                Dim tsName As String = TuPianLuJing(OpenFileDialog1.FileName)
                 EditTextSub(tsName, "q49", 1)
                 Try
-                    Dim img As Image = Image.FromFile(strApp & "/" & tsName)
-                    Dim iconBmp As New Bitmap(img, Button2.Width - 2, Button2.Height - 2)
+                    Dim img As Image = Image.FromFile(Application.StartupPath & "/" & tsName)
+                    Button2.Image = New Bitmap(img, Button2.Width - 2, Button2.Height - 2)
                     img.Dispose()
-                    Button2.Image = iconBmp
                 Catch ex As Exception
                 End Try
             End If
@@ -165,15 +155,12 @@ Partial Public Class Form2
             OpenFileDialog1.FileName = ""
             OpenFileDialog1.Filter = "Wav　文件(*.wav)|*.wav"
             OpenFileDialog1.ShowDialog()
-            Dim T As String
-            Dim mydir As String = Application.StartupPath
-            Dim filename As String = OpenFileDialog1.FileName
-            If filename = "" Then Exit Sub
-            If Microsoft.VisualBasic.Left(filename, Len(mydir)) = mydir Then
-                T = Microsoft.VisualBasic.Right(Replace(filename, mydir, ""), Len(Replace(filename, mydir, "")) - 1)
-            Else
-                File.Copy(filename, mydir + "/sound/" + Path.GetFileName(filename), True)
-                T = "sound/" + Path.GetFileName(filename)
+            If OpenFileDialog1.FileName = "" Then Exit Sub
+            Dim T As String = XiangDuiLuJing(OpenFileDialog1.FileName)
+            ' A file from elsewhere is copied into the sound folder.
+            If T = OpenFileDialog1.FileName Then
+                File.Copy(T, Application.StartupPath & "/sound/" & Path.GetFileName(T), True)
+                T = "sound/" & Path.GetFileName(T)
             End If
             EditTextSub(T, "q109", 1)
             PlayFile(T)
