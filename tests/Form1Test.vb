@@ -45,4 +45,15 @@ Public Class Form1Test
         Assert.Equal(at.X + 50, f.Location.X)
         Assert.Equal(at.Y, f.Location.Y)
     End Sub
+
+    <Fact>
+    Public Sub LinkReachesTheBrowser()
+        FreshDatabase()
+        Dim f As Form1 = Start()
+        Dim log As String = Environment.GetEnvironmentVariable("XDG_OPEN_LOG")
+        IO.File.Delete(log)
+        Raise(f.LinkLabel3, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(f.LinkLabel3.Links(0)))
+        Pump(1000)
+        Assert.Equal("http://eggshop.example/", IO.File.ReadAllText(log).Trim())
+    End Sub
 End Class

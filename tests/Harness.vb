@@ -52,7 +52,7 @@ Public Module Harness
 
     ''' <summary>Raises a control's event as the mouse or keyboard does, e.g. "OnClick", and lets it run.</summary>
     Sub Raise(ByVal c As Control, ByVal name As String, Optional ByVal e As EventArgs = Nothing)
-        GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {If(e, EventArgs.Empty)})
+        c.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {If(e, EventArgs.Empty)})
         Pump(20)
     End Sub
 
