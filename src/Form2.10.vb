@@ -135,7 +135,14 @@ Partial Public Class Form2
             OpenFileDialog1.Filter = "All Image Files|*.bmp;*.gif;*.jpeg;*.jpg;*.png"
             OpenFileDialog1.ShowDialog()
             If OpenFileDialog1.FileName <> "" Then
-                Dim tsName As String = TuPianLuJing(OpenFileDialog1.FileName)
+                Dim tsName As String = XiangDuiLuJing(OpenFileDialog1.FileName)
+                ' A file from elsewhere is shrunk by GetMinPic1 and saved into images, as Button3_Click does.
+                If tsName = OpenFileDialog1.FileName Then
+                    Pzz = GetMinPic1(Image.FromFile(tsName))
+                    Pzz.Save(Application.StartupPath & "/images/" & Path.GetFileName(tsName))
+                    Pzz = Nothing
+                    tsName = "images/" & Path.GetFileName(tsName)
+                End If
                 EditTextSub(tsName, "q49", 1)
                 Try
                     Dim img As Image = Image.FromFile(Application.StartupPath & "/" & tsName)
