@@ -70,13 +70,13 @@ Public Class Form3
     End Function
 
     ''' <summary>
-    ''' Plays a WAV by its path relative to the program folder, stopping the sound before it: one player for the
-    ''' program, so no sound keeps running after a newer one. A missing or bad sound is skipped.
+    ''' Plays a WAV by its full path or its path relative to the program folder, stopping the sound before it: one
+    ''' player for the program, so no sound keeps running after a newer one. A missing or bad sound is skipped.
     ''' </summary>
     Shared Sub BoFang(ByVal LuJing As String)
         Try
             If Not ShengYinQi Is Nothing Then ShengYinQi.Stop()
-            ShengYinQi = New System.Media.SoundPlayer(Application.StartupPath & "/" & LuJing)
+            ShengYinQi = New System.Media.SoundPlayer(If(IO.Path.IsPathRooted(LuJing), LuJing, Application.StartupPath & "/" & LuJing))
             ShengYinQi.Load()
             ShengYinQi.Play()
         Catch ex As Exception
@@ -164,7 +164,7 @@ Public Class Form3
 
         ZiTi.SheZiTi(JiangMing, Q(8))
         ZiTi.SheZiTi(ShengYuLabel, Q(64))
-        ShengYuLabel.Top = WeiZhi(Q(65), Gao - 50)
+        ShengYuLabel.Top = WeiZhi(Q(65), Gao - ShengYuLabel.Height - 30)
         ShengYuLabel.Left = WeiZhi(Q(66), 20)
         XianShiShengYu()
 
@@ -355,18 +355,21 @@ Public Class Form3
 
         If My.Forms.Form1.ZhuCeBool = False And ZaCiShu >= 3 Then
             MsgBox("您正在使用的是试用版，试用版只能砸3次金蛋。")
+            Me.Focus()
             Exit Sub
         End If
 
         ' 需要提交资料时，次数用完先填写资料（Form9 设置 ShengYu 和 ShuRu），这次不砸蛋。
         If Q(27) = "0" And ShengYu <= 0 Then
             My.Forms.Form9.ShowDialog()
+            Me.Focus()
             Exit Sub
         End If
 
         Dim JiangId As Integer = ChouJiang()
         If JiangId = 0 Then
             MsgBox("奖品已经抽完了。")
+            Me.Focus()
             Exit Sub
         End If
 
@@ -452,7 +455,6 @@ Public Class Form3
             JiangTu.Top = WeiZhi(Q(6), 90)
             JiangTu.Left = WeiZhi(Q(7), (Kuan - JiangTu.Width) \ 2)
             JiangTu.Visible = True
-            JiangTu.BringToFront()
         End If
         If Q(130) = "0" Then
             JiangMing.Text = DaiMing

@@ -66,6 +66,23 @@ Public Class Form3Test
     End Sub
 
     <Fact>
+    Public Sub SoundsChosenOutsideTheProgramFolderPlayFromTheirFullPath()
+        Dim mulu As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(mulu)
+        Dim ZaSheng As String = IO.Path.Combine(mulu, "za.wav"), JiangSheng As String = IO.Path.Combine(mulu, "win.wav")
+        IO.File.Copy(IO.Path.Combine(Application.StartupPath, "sound/za.wav"), ZaSheng)
+        IO.File.Copy(IO.Path.Combine(Application.StartupPath, "sound/win.wav"), JiangSheng)
+        Dim f3 As Form3 = KaiPing("update qnbase set Q34='1'", "update jindan set Q9='" & ZaSheng & "'", "update jiangxiang set Q3='" & JiangSheng & "'")
+        Dim ShengYinQi = Function() GetType(Form3).GetField("ShengYinQi", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        Za(f3, 0)
+        Assert.Equal(ZaSheng, ShengYinQi().SoundLocation)
+        Assert.True(ShengYinQi().IsLoadCompleted)
+        Pump(900)
+        Assert.Equal(JiangSheng, ShengYinQi().SoundLocation)
+        Assert.True(ShengYinQi().IsLoadCompleted)
+    End Sub
+
+    <Fact>
     Public Sub DragSavesEggPlace()
         Dim f3 As Form3 = KaiPing()
         Dim d As PictureBox = Dan(f3, 0)
