@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Data.OleDb
 
 Partial Public Class Form2
     Inherits System.Windows.Forms.Form
@@ -114,13 +113,7 @@ Partial Public Class Form2
             Kj.Font = FontDialog1.Font
             Kj.ForeColor = FontDialog1.Color
             If Strings.Left(Kj.Name, 2) = "SR" Then
-                Dim cn As New OleDbConnection
-                cn.ConnectionString = DB_CnStr() : cn.Open()
-                Dim cm As New OleDbCommand("update shuru set [Q" & UCase(Strings.Right(Kj.Name, 1)) & "]=? where [Q0]=?", cn)
-                cm.Parameters.AddWithValue("?", ZiTiStr(FontDialog1.Font, FontDialog1.Color))
-                cm.Parameters.AddWithValue("?", Mid(Kj.Name, 3, 1))
-                cm.ExecuteNonQuery()
-                cn.Close() : cn = Nothing
+                GengXinLie("shuru", "Q" & UCase(Strings.Right(Kj.Name, 1)), ZiTiStr(FontDialog1.Font, FontDialog1.Color), Mid(Kj.Name, 3, 1))
             Else
                 EditTextSub(ZiTiStr(FontDialog1.Font, FontDialog1.Color), "q" & Mid(Kj.Name, 2), 1)
             End If

@@ -240,7 +240,7 @@ Partial Public Class Form2
     ''' <summary>
     ''' Adds one prize per item, copying every other column from the template prize in ComboBox3. With TuPian the
     ''' items are image files: the name is the file name and the picture is brought into images/. Otherwise the
-    ''' items are the names and the template's picture is kept.
+    ''' items are the names and the template's picture is kept. A file that is no picture gives a message and is left out.
     ''' </summary>
     Sub DaoRu(ByVal XiangS As List(Of String), ByVal TuPian As Boolean)
         Panel7.Visible = True
@@ -255,7 +255,12 @@ Partial Public Class Form2
             If TuPian Then
                 cmd.CommandText = "insert into jiangxiang ([q1],[q3],[q4],[q5],[q6],[q7],[q8],[q11]) select ?,[q3],[q4],[q5],[q6],[q7],[q8],? from jiangxiang where [q0]=?"
                 cmd.Parameters.AddWithValue("?", Path.GetFileNameWithoutExtension(x))
-                cmd.Parameters.AddWithValue("?", TuPianLuJing(x))
+                Try
+                    cmd.Parameters.AddWithValue("?", TuPianLuJing(x))
+                Catch ex As Exception
+                    MsgBox(ex.Message & vbCrLf & "请关闭抽奖界面后重试。" & vbCrLf & vbCrLf & LianXi)
+                    Continue For
+                End Try
             Else
                 cmd.CommandText = "insert into jiangxiang ([q1],[q3],[q4],[q5],[q6],[q7],[q8],[q11]) select ?,[q3],[q4],[q5],[q6],[q7],[q8],[q11] from jiangxiang where [q0]=?"
                 cmd.Parameters.AddWithValue("?", x)

@@ -95,11 +95,14 @@ Public Class Form2RowsTest
             Call New Bitmap(4, 4).Save(Path.Combine(mulu, m))
         Next
         File.WriteAllText(Path.Combine(mulu, "说明.txt"), "x")
+        File.WriteAllText(Path.Combine(mulu, "导入丙.png"), "x")
         f2.Button15.PerformClick()
         f2.ComboBox3.SelectedIndex = 1
         f2.FolderBrowserDialog1.SelectedPath = mulu
         Answer("OK")
         f2.B3.PerformClick()
+        ' A file that is no picture gives a message, and the files after it are still imported.
+        Assert.Contains(Messages, Function(m) m.Contains("请关闭抽奖界面后重试"))
         Assert.Equal(7L, Count("jiangxiang"))
         Assert.Equal("2|images/导入乙.jpg", Scalar("select Q4 || '|' || Q11 from jiangxiang where Q1='导入乙'"))
         Assert.True(File.Exists(Path.Combine(Application.StartupPath, "images/导入甲.png")))
