@@ -57,7 +57,7 @@ Partial Public Class Form2
         If isFirstPostBack Then
             Dim Kj As TextBox = sender
             Dim STR3 As String = Kj.Text
-            If IsNumeric(STR3) Then STR3 = CInt(STR3) Else STR3 = ""
+            If IsNumeric(STR3) AndAlso Math.Abs(CDbl(STR3)) <= Integer.MaxValue Then STR3 = CInt(STR3) Else STR3 = ""
             ' Writing back raises TextChanged again when the text differs; the nested call saves the same value.
             Kj.Text = STR3
             EditTextSub(Kj.Text, "q" & Mid(Kj.Name, 2), 1)
@@ -131,8 +131,11 @@ Partial Public Class Form2
                 Dim tsName As String = XiangDuiLuJing(OpenFileDialog1.FileName)
                 ' A file from elsewhere is shrunk by GetMinPic1 and saved into images, as Button3_Click does.
                 If tsName = OpenFileDialog1.FileName Then
-                    Pzz = GetMinPic1(Image.FromFile(tsName))
+                    Dim YuanTu As Image = Image.FromFile(tsName)
+                    Pzz = GetMinPic1(YuanTu)
                     Pzz.Save(Application.StartupPath & "/images/" & Path.GetFileName(tsName))
+                    Pzz.Dispose()
+                    YuanTu.Dispose()
                     Pzz = Nothing
                     tsName = "images/" & Path.GetFileName(tsName)
                 End If
@@ -165,6 +168,7 @@ Partial Public Class Form2
             EditTextSub(T, "q109", 1)
             PlayFile(T)
         Catch ex As Exception
+            MsgBox(ex.Message & vbCrLf & "请关闭抽奖界面后重试。" & vbCrLf & vbCrLf & LianXi)
         End Try
     End Sub
 

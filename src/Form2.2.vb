@@ -101,7 +101,7 @@ Partial Public Class Form2
                 GengXinLie("jindan", "q1", CStr(sender.text), str(1))
             Else
                 Dim num As Integer
-                If IsNumeric(sender.text) = False OrElse sender.text < 0 Then
+                If IsNumeric(sender.text) = False OrElse sender.text < 0 OrElse sender.text > Integer.MaxValue Then
                     num = 0
                 Else
                     num = sender.text
@@ -320,7 +320,7 @@ Partial Public Class Form2
             Dim Lie As String = Mid(sender.Name, 4, 1)
             Dim STR3 As String = sender.Text
             If Lie <> "a" And Lie <> "b" Then
-                If Not IsNumeric(STR3) Then
+                If Not IsNumeric(STR3) OrElse Math.Abs(CDbl(STR3)) > Integer.MaxValue Then
                     STR3 = ""
                 Else
                     STR3 = CInt(STR3)
@@ -355,7 +355,7 @@ Partial Public Class Form2
     ' A file inside the program folder becomes its path relative to it, as Button1_Click does; others stay as they are.
     Function XiangDuiLuJing(ByVal MyPath As String) As String
         Dim MyStartPath As String = Application.StartupPath
-        If Strings.Left(MyPath, Len(MyStartPath)) = MyStartPath Then
+        If Strings.Left(MyPath, Len(MyStartPath) + 1) = MyStartPath & Path.DirectorySeparatorChar Then
             MyPath = Strings.Right(Strings.Replace(MyPath, MyStartPath, "", 1, -1, CompareMethod.Binary), Len(Strings.Replace(MyPath, MyStartPath, "", 1, -1, CompareMethod.Binary)) - 1)
         End If
         Return MyPath
@@ -369,6 +369,7 @@ Partial Public Class Form2
             Dim YSrc As Image = Image.FromFile(WenJian)
             Pzz = GetMinPic(YSrc)
             Pzz.Save(Application.StartupPath & "/images/" & Path.GetFileName(WenJian))
+            Pzz.Dispose()
             Pzz = Nothing
             YSrc.Dispose()
             LuJing = "images/" & Path.GetFileName(WenJian)

@@ -68,15 +68,18 @@ Partial Public Class Form2
                 ' A file inside the startup folder is stored as a relative path. With a start path
                 ' of "C:\App", "C:\App\images\a.png" becomes "images\a.png", and the character
                 ' dropped is the leading separator.
-                If Strings.Left(MyPath, Len(MyStartPath)) = MyStartPath Then
+                If Strings.Left(MyPath, Len(MyStartPath) + 1) = MyStartPath & System.IO.Path.DirectorySeparatorChar Then
                     MyPath = Strings.Right(Strings.Replace(MyPath, MyStartPath, "", 1, -1, CompareMethod.Binary), Len(Strings.Replace(MyPath, MyStartPath, "", 1, -1, CompareMethod.Binary)) - 1)
                 Else
                     ' A file outside the startup folder is shrunk and saved into images under its
                     ' own file name, and that relative name is what gets stored.
                     Dim MyPathSave As String
                     MyPathSave = Application.StartupPath & "/images/"
-                    Pzz = GetMinPic(Image.FromFile(OpenFileDialog1.FileName))
+                    Dim YuanTu As Image = Image.FromFile(OpenFileDialog1.FileName)
+                    Pzz = GetMinPic(YuanTu)
                     Pzz.Save(MyPathSave & System.IO.Path.GetFileName(OpenFileDialog1.FileName))
+                    Pzz.Dispose()
+                    YuanTu.Dispose()
                     Pzz = Nothing
                     MyPath = "images/" & System.IO.Path.GetFileName(OpenFileDialog1.FileName)
                 End If
@@ -113,9 +116,12 @@ Partial Public Class Form2
         StrUpdate = "update qnbase set [" & IdStr & "]=? where [q0]=" & IdInt & ""
         dcUpdate = New OleDbCommand(StrUpdate, cnData)
         dcUpdate.Parameters.AddWithValue("?", If(NameStr, ""))
-        dcUpdate.ExecuteNonQuery()
-        cnData.Close()
-        cnData = Nothing
+        Try
+            dcUpdate.ExecuteNonQuery()
+        Finally
+            cnData.Close()
+            cnData = Nothing
+        End Try
     End Sub
 
     Private Sub JX1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -262,20 +268,20 @@ Partial Public Class Form2
         OpenFileDialog1.Filter = "Wav　文件(*.wav)|*.wav"
         OpenFileDialog1.ShowDialog()
         Dim MyArray() As Object = Split(sender.name, "_")
-        Dim cnData As New OleDbConnection
-        cnData.ConnectionString = DB_CnStr()
-        cnData.Open()
         Dim MyStartPath As String
         MyStartPath = Application.StartupPath
         Dim MyPath As String
         MyPath = OpenFileDialog1.FileName
         ' Paths inside the startup folder are made relative as in Button1_Click. Other paths are
         ' stored in full, and the sound file is not copied.
-        If Strings.Left(MyPath, Len(MyStartPath)) = MyStartPath Then
+        If Strings.Left(MyPath, Len(MyStartPath) + 1) = MyStartPath & System.IO.Path.DirectorySeparatorChar Then
             MyPath = Strings.Right(Strings.Replace(MyPath, MyStartPath, "", 1, -1, CompareMethod.Binary), Len(Strings.Replace(MyPath, MyStartPath, "", 1, -1, CompareMethod.Binary)) - 1)
         End If
         ' A cancelled dialog leaves FileName empty, so nothing is saved or played.
         If MyPath <> "" Then
+            Dim cnData As New OleDbConnection
+            cnData.ConnectionString = DB_CnStr()
+            cnData.Open()
             Dim dcUpdate As New OleDbCommand
             Dim StrUpdate As String
             StrUpdate = "update jiangxiang set [q3]=? where [q0]=" & MyArray(1) & ""

@@ -23,7 +23,7 @@ Partial Public Class Form2
             ElseIf IsNumeric(sender.text) = False Then
                 num = 0
                 sender.text = 0
-            ElseIf sender.text < 0 Then
+            ElseIf sender.text < 0 Or sender.text > Integer.MaxValue Then
                 num = 0
                 sender.text = 0
             Else
@@ -60,7 +60,7 @@ Partial Public Class Form2
             If IsDBNull(sender.text) = True Then
                 num = 0
                 sender.text = 0
-            ElseIf IsNumeric(sender.text) = False Then
+            ElseIf IsNumeric(sender.text) = False OrElse Math.Abs(CDbl(sender.text)) > Integer.MaxValue Then
                 num = 0
                 sender.text = 0
             Else
@@ -130,7 +130,7 @@ Partial Public Class Form2
             If IsDBNull(sender.text) = True Then
                 num = 0
                 sender.text = 0
-            ElseIf IsNumeric(sender.text) = False Then
+            ElseIf IsNumeric(sender.text) = False OrElse Math.Abs(CDbl(sender.text)) > Integer.MaxValue Then
                 num = 0
                 sender.text = 0
             Else
@@ -167,8 +167,11 @@ Partial Public Class Form2
 
             conn.Close()
             conn = Nothing
-            ' Per-prize controls are removed before ShowJX is called, because the deleted prize's
-            ' boxes would otherwise stay on the panel.
+            ' Per-prize controls are removed and disposed before ShowJX is called, because the deleted
+            ' prize's boxes would otherwise stay on the panel, and their window handles in memory.
+            For Each Kj As Control In Panel1.Controls.Cast(Of Control)().ToList()
+                Kj.Dispose()
+            Next
             Panel1.Controls.Clear()
             ShowJX()
         End If

@@ -237,13 +237,13 @@ Partial Public Class Form2
                     Me.Panel1.Controls("JX4_" & rs.Item("Q0")).Enabled = False
                     ' In count mode the JX4 box takes the count only when Q5 is above 0. Otherwise
                     ' it keeps the Q4 value just loaded.
-                    If CInt(rs.Item("Q5").ToString()) > 0 Then
+                    If Val(rs.Item("Q5").ToString()) > 0 Then
                         Me.Panel1.Controls("JX4_" & rs.Item("Q0")).Text = Me.Panel1.Controls("JX5_" & rs.Item("Q0")).text
                     End If
                     Me.Panel1.Controls("JX5_" & rs.Item("Q0")).BackColor = Color.PaleTurquoise
                 End If
                 If Pzs > 0 Then
-                    Me.Panel1.Controls("JX6_" & rs.Item("Q0")).text = Math.Round(CInt(Me.Panel1.Controls("JX4_" & rs.Item("Q0")).Text) / Pzs * 100, 2) & "%"
+                    Me.Panel1.Controls("JX6_" & rs.Item("Q0")).text = Math.Round(Val(Me.Panel1.Controls("JX4_" & rs.Item("Q0")).Text) / Pzs * 100, 2) & "%"
                 Else
                     Me.Panel1.Controls("JX6_" & rs.Item("Q0")).text = "0%"
                 End If
@@ -268,7 +268,7 @@ Partial Public Class Form2
                 ' A file inside the program folder is stored relative to it, with the folder
                 ' prefix and its separator dropped. For example, "C:\app\images\a.png" under
                 ' "C:\app" becomes "images\a.png".
-                If Microsoft.VisualBasic.Left(strfilename, Len(ppath)) = ppath Then
+                If Microsoft.VisualBasic.Left(strfilename, Len(ppath) + 1) = ppath & System.IO.Path.DirectorySeparatorChar Then
                     strfilename = Microsoft.VisualBasic.Right(Replace(strfilename, ppath, "", 1, -1, CompareMethod.Binary), _
                         Len(Replace(strfilename, ppath, "", 1, -1, CompareMethod.Binary)) - 1)
                 Else
@@ -276,8 +276,11 @@ Partial Public Class Form2
                     strfilename = Application.StartupPath & "/images/"
                     ' A file from elsewhere is shrunk by GetMinPic and saved under the same file
                     ' name in the images folder. An existing file with that name is replaced.
-                    Pzz = GetMinPic(Image.FromFile(OpenFileDialog1.FileName))
+                    Dim YuanTu As Image = Image.FromFile(OpenFileDialog1.FileName)
+                    Pzz = GetMinPic(YuanTu)
                     Pzz.Save(strfilename & System.IO.Path.GetFileName(OpenFileDialog1.FileName))
+                    Pzz.Dispose()
+                    YuanTu.Dispose()
                     Pzz = Nothing
                     strfilename = "images/" & System.IO.Path.GetFileName(OpenFileDialog1.FileName)
                 End If
@@ -316,9 +319,12 @@ Partial Public Class Form2
             ' The path is passed as a parameter. Only the row id, taken from the control name, is
             ' placed in the SQL text.
             sQl.Parameters.AddWithValue("@q11", strfilename)
-            sQl.ExecuteNonQuery()
-            bm.Close()
-            bm = Nothing
+            Try
+                sQl.ExecuteNonQuery()
+            Finally
+                bm.Close()
+                bm = Nothing
+            End Try
         Catch ex As Exception
             ' Any failure in choosing, copying or saving shows the message together with the
             ' contact text.
@@ -400,7 +406,7 @@ Partial Public Class Form2
             If IsDBNull(STR3) = True Then
                 STR3 = ""
             Else
-                If Not IsNumeric(STR3) Then
+                If Not IsNumeric(STR3) OrElse Math.Abs(CDbl(STR3)) > Integer.MaxValue Then
                     STR3 = ""
                 Else
                     STR3 = CInt(STR3)
@@ -432,7 +438,7 @@ Partial Public Class Form2
             If IsDBNull(STR3) = True Then
                 STR3 = ""
             Else
-                If Not IsNumeric(STR3) Then
+                If Not IsNumeric(STR3) OrElse Math.Abs(CDbl(STR3)) > Integer.MaxValue Then
                     STR3 = ""
                 Else
                     STR3 = CInt(STR3)
@@ -461,7 +467,7 @@ Partial Public Class Form2
             If IsDBNull(STR3) = True Then
                 STR3 = ""
             Else
-                If Not IsNumeric(STR3) Then
+                If Not IsNumeric(STR3) OrElse Math.Abs(CDbl(STR3)) > Integer.MaxValue Then
                     STR3 = ""
                 Else
                     STR3 = CInt(STR3)
@@ -490,7 +496,7 @@ Partial Public Class Form2
             If IsDBNull(STR3) = True Then
                 STR3 = ""
             Else
-                If Not IsNumeric(STR3) Then
+                If Not IsNumeric(STR3) OrElse Math.Abs(CDbl(STR3)) > Integer.MaxValue Then
                     STR3 = ""
                 Else
                     STR3 = CInt(STR3)

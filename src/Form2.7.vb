@@ -21,11 +21,11 @@ Partial Public Class Form2
             strT54 = Me.T54.Text
             If IsDBNull(strT54) Then
                 strT54 = ""
-            ElseIf Not IsNumeric(strT54) Then
+            ElseIf Not IsNumeric(strT54) OrElse Math.Abs(CDbl(strT54)) > Integer.MaxValue Then
                 strT54 = ""
             Else
                 ' CInt rounds half to even, so "2.5" becomes 2 and "3.5" becomes 4. A value beyond
-                ' the Int32 range throws OverflowException, which this handler does not catch.
+                ' the Int32 range was cleared above, like text that is not a number.
                 strT54 = CInt(strT54)
             End If
             ' Assigning Text raises TextChanged again when the text differs, as when "7.0" becomes
@@ -55,7 +55,7 @@ Partial Public Class Form2
             strT55 = Me.T55.Text
             If IsDBNull(strT55) Then
                 strT55 = ""
-            ElseIf Not IsNumeric(strT55) Then
+            ElseIf Not IsNumeric(strT55) OrElse Math.Abs(CDbl(strT55)) > Integer.MaxValue Then
                 strT55 = ""
             Else
                 strT55 = CInt(strT55)
@@ -81,7 +81,7 @@ Partial Public Class Form2
             strT56 = Me.T56.Text
             If IsDBNull(strT56) Then
                 strT56 = ""
-            ElseIf Not IsNumeric(strT56) Then
+            ElseIf Not IsNumeric(strT56) OrElse Math.Abs(CDbl(strT56)) > Integer.MaxValue Then
                 strT56 = ""
             Else
                 strT56 = CInt(strT56)
@@ -114,15 +114,18 @@ Partial Public Class Form2
                 ' A file already under the program folder is stored by its path relative to
                 ' StartupPath. With StartupPath "C:\App" and file "C:\App\img\a.png", removing the
                 ' prefix leaves "\img\a.png", and dropping its first character gives "img\a.png".
-                If Strings.Left(tsName, Len(strApp)) = strApp Then
+                If Strings.Left(tsName, Len(strApp) + 1) = strApp & System.IO.Path.DirectorySeparatorChar Then
                     tsName = Strings.Right(Replace(tsName, strApp, ""), Len(Replace(tsName, strApp, "")) - 1)
                 Else
                     ' Any other file is passed through GetMinPic1 and saved under images with its
                     ' original file name, replacing a same-named file already there. The stored
                     ' path is then "images/" followed by that name.
                     tsName = System.Windows.Forms.Application.StartupPath & "/images/"
-                    Pzz = GetMinPic1(System.Drawing.Image.FromFile(OpenFileDialog1.FileName))
+                    Dim YuanTu As System.Drawing.Image = System.Drawing.Image.FromFile(OpenFileDialog1.FileName)
+                    Pzz = GetMinPic1(YuanTu)
                     Pzz.Save(tsName & System.IO.Path.GetFileName(OpenFileDialog1.FileName))
+                    Pzz.Dispose()
+                    YuanTu.Dispose()
                     Pzz = Nothing
                     tsName = "images/" & System.IO.Path.GetFileName(OpenFileDialog1.FileName)
                 End If
@@ -175,12 +178,15 @@ Partial Public Class Form2
             Dim strApp As String = System.Windows.Forms.Application.StartupPath
             Dim tsName As String = OpenFileDialog1.FileName
             If tsName <> "" Then
-                If Strings.Left(tsName, Len(strApp)) = strApp Then
+                If Strings.Left(tsName, Len(strApp) + 1) = strApp & System.IO.Path.DirectorySeparatorChar Then
                     tsName = Strings.Right(Replace(tsName, strApp, ""), Len(Replace(tsName, strApp, "")) - 1)
                 Else
                     tsName = System.Windows.Forms.Application.StartupPath & "/images/"
-                    Pzz = GetMinPic1(System.Drawing.Image.FromFile(OpenFileDialog1.FileName))
+                    Dim YuanTu As System.Drawing.Image = System.Drawing.Image.FromFile(OpenFileDialog1.FileName)
+                    Pzz = GetMinPic1(YuanTu)
                     Pzz.Save(tsName & System.IO.Path.GetFileName(OpenFileDialog1.FileName))
+                    Pzz.Dispose()
+                    YuanTu.Dispose()
                     Pzz = Nothing
                     tsName = "images/" & System.IO.Path.GetFileName(OpenFileDialog1.FileName)
                 End If
@@ -208,7 +214,7 @@ Partial Public Class Form2
             strT59 = Me.T59.Text
             If IsDBNull(strT59) Then
                 strT59 = ""
-            ElseIf Not IsNumeric(strT59) Then
+            ElseIf Not IsNumeric(strT59) OrElse Math.Abs(CDbl(strT59)) > Integer.MaxValue Then
                 strT59 = ""
             Else
                 strT59 = CInt(strT59)
@@ -234,7 +240,7 @@ Partial Public Class Form2
             strT60 = Me.T60.Text
             If IsDBNull(strT60) Then
                 strT60 = ""
-            ElseIf Not IsNumeric(strT60) Then
+            ElseIf Not IsNumeric(strT60) OrElse Math.Abs(CDbl(strT60)) > Integer.MaxValue Then
                 strT60 = ""
             Else
                 strT60 = CInt(strT60)
@@ -260,7 +266,7 @@ Partial Public Class Form2
             strT61 = Me.T61.Text
             If IsDBNull(strT61) Then
                 strT61 = ""
-            ElseIf Not IsNumeric(strT61) Then
+            ElseIf Not IsNumeric(strT61) OrElse Math.Abs(CDbl(strT61)) > Integer.MaxValue Then
                 strT61 = ""
             Else
                 strT61 = CInt(strT61)
@@ -286,7 +292,7 @@ Partial Public Class Form2
             strT62 = Me.T62.Text
             If IsDBNull(strT62) Then
                 strT62 = ""
-            ElseIf Not IsNumeric(strT62) Then
+            ElseIf Not IsNumeric(strT62) OrElse Math.Abs(CDbl(strT62)) > Integer.MaxValue Then
                 strT62 = ""
             Else
                 strT62 = CInt(strT62)
@@ -380,7 +386,7 @@ Partial Public Class Form2
             strT65 = Me.T65.Text
             If IsDBNull(strT65) Then
                 strT65 = ""
-            ElseIf Not IsNumeric(strT65) Then
+            ElseIf Not IsNumeric(strT65) OrElse Math.Abs(CDbl(strT65)) > Integer.MaxValue Then
                 strT65 = ""
             Else
                 strT65 = CInt(strT65)
@@ -406,7 +412,7 @@ Partial Public Class Form2
             strT66 = Me.T66.Text
             If IsDBNull(strT66) Then
                 strT66 = ""
-            ElseIf Not IsNumeric(strT66) Then
+            ElseIf Not IsNumeric(strT66) OrElse Math.Abs(CDbl(strT66)) > Integer.MaxValue Then
                 strT66 = ""
             Else
                 strT66 = CInt(strT66)
@@ -430,12 +436,15 @@ Partial Public Class Form2
             Dim strApp As String = System.Windows.Forms.Application.StartupPath
             Dim tsName As String = OpenFileDialog1.FileName
             If tsName <> "" Then
-                If Strings.Left(tsName, Len(strApp)) = strApp Then
+                If Strings.Left(tsName, Len(strApp) + 1) = strApp & System.IO.Path.DirectorySeparatorChar Then
                     tsName = Strings.Right(Replace(tsName, strApp, ""), Len(Replace(tsName, strApp, "")) - 1)
                 Else
                     tsName = System.Windows.Forms.Application.StartupPath & "/images/"
-                    Pzz = GetMinPic1(System.Drawing.Image.FromFile(OpenFileDialog1.FileName))
+                    Dim YuanTu As System.Drawing.Image = System.Drawing.Image.FromFile(OpenFileDialog1.FileName)
+                    Pzz = GetMinPic1(YuanTu)
                     Pzz.Save(tsName & System.IO.Path.GetFileName(OpenFileDialog1.FileName))
+                    Pzz.Dispose()
+                    YuanTu.Dispose()
                     Pzz = Nothing
                     tsName = "images/" & System.IO.Path.GetFileName(OpenFileDialog1.FileName)
                 End If
@@ -463,7 +472,7 @@ Partial Public Class Form2
             strT68 = Me.T68.Text
             If IsDBNull(strT68) Then
                 strT68 = ""
-            ElseIf Not IsNumeric(strT68) Then
+            ElseIf Not IsNumeric(strT68) OrElse Math.Abs(CDbl(strT68)) > Integer.MaxValue Then
                 strT68 = ""
             Else
                 strT68 = CInt(strT68)
@@ -489,7 +498,7 @@ Partial Public Class Form2
             strT69 = Me.T69.Text
             If IsDBNull(strT69) Then
                 strT69 = ""
-            ElseIf Not IsNumeric(strT69) Then
+            ElseIf Not IsNumeric(strT69) OrElse Math.Abs(CDbl(strT69)) > Integer.MaxValue Then
                 strT69 = ""
             Else
                 strT69 = CInt(strT69)
@@ -515,7 +524,7 @@ Partial Public Class Form2
             strT70 = Me.T70.Text
             If IsDBNull(strT70) Then
                 strT70 = ""
-            ElseIf Not IsNumeric(strT70) Then
+            ElseIf Not IsNumeric(strT70) OrElse Math.Abs(CDbl(strT70)) > Integer.MaxValue Then
                 strT70 = ""
             Else
                 strT70 = CInt(strT70)
@@ -541,7 +550,7 @@ Partial Public Class Form2
             strT71 = Me.T71.Text
             If IsDBNull(strT71) Then
                 strT71 = ""
-            ElseIf Not IsNumeric(strT71) Then
+            ElseIf Not IsNumeric(strT71) OrElse Math.Abs(CDbl(strT71)) > Integer.MaxValue Then
                 strT71 = ""
             Else
                 strT71 = CInt(strT71)
@@ -622,14 +631,17 @@ Partial Public Class Form2
             Dim strApp As String = System.Windows.Forms.Application.StartupPath
             Dim tsName As String = OpenFileDialog1.FileName
             If tsName <> "" Then
-                If Strings.Left(tsName, Len(strApp)) = strApp Then
+                If Strings.Left(tsName, Len(strApp) + 1) = strApp & System.IO.Path.DirectorySeparatorChar Then
                     tsName = Strings.Right(Replace(tsName, strApp, ""), Len(Replace(tsName, strApp, "")) - 1)
                 Else
                     tsName = System.Windows.Forms.Application.StartupPath & "/images/"
                     ' Unlike the other three image buttons, this one shrinks the copy with
                     ' GetMinPic rather than GetMinPic1.
-                    Pzz = GetMinPic(System.Drawing.Image.FromFile(OpenFileDialog1.FileName))
+                    Dim YuanTu As System.Drawing.Image = System.Drawing.Image.FromFile(OpenFileDialog1.FileName)
+                    Pzz = GetMinPic(YuanTu)
                     Pzz.Save(tsName & System.IO.Path.GetFileName(OpenFileDialog1.FileName))
+                    Pzz.Dispose()
+                    YuanTu.Dispose()
                     Pzz = Nothing
                     tsName = "images/" & System.IO.Path.GetFileName(OpenFileDialog1.FileName)
                 End If

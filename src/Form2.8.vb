@@ -32,12 +32,12 @@ Partial Public Class Form2
         Dim m1 As String = T78.Text
         If IsDBNull(m1) Then
             m1 = ""
-        ElseIf Not IsNumeric(m1) Then
+        ElseIf Not IsNumeric(m1) OrElse Math.Abs(CDbl(m1)) > Integer.MaxValue Then
             m1 = ""
         Else
             ' CInt rounds to the nearest whole number, with halves going to even: "3.7" becomes
-            ' "4" and "2.5" becomes "2". A number beyond the Integer range throws here, before
-            ' anything is saved.
+            ' "4" and "2.5" becomes "2". A number beyond the Integer range was cleared above, like
+            ' text that is not a number.
             m1 = CInt(m1)
         End If
         ' Setting Text raises TextChanged again only when the text changes. Cleaned text maps to
@@ -62,7 +62,7 @@ Partial Public Class Form2
         Dim m1 As String = T79.Text
         If IsDBNull(m1) Then
             m1 = ""
-        ElseIf Not IsNumeric(m1) Then
+        ElseIf Not IsNumeric(m1) OrElse Math.Abs(CDbl(m1)) > Integer.MaxValue Then
             m1 = ""
         Else
             m1 = CInt(m1)
@@ -85,7 +85,7 @@ Partial Public Class Form2
         Dim m1 As String = T80.Text
         If IsDBNull(m1) Then
             m1 = ""
-        ElseIf Not IsNumeric(m1) Then
+        ElseIf Not IsNumeric(m1) OrElse Math.Abs(CDbl(m1)) > Integer.MaxValue Then
             m1 = ""
         Else
             m1 = CInt(m1)
@@ -108,7 +108,7 @@ Partial Public Class Form2
         Dim m1 As String = T81.Text
         If IsDBNull(m1) Then
             m1 = ""
-        ElseIf Not IsNumeric(m1) Then
+        ElseIf Not IsNumeric(m1) OrElse Math.Abs(CDbl(m1)) > Integer.MaxValue Then
             m1 = ""
         Else
             m1 = CInt(m1)
@@ -151,13 +151,14 @@ Partial Public Class Form2
             ' A file under the program folder is stored relative to it. With StartupPath "C:\App",
             ' "C:\App\images\a.png" becomes "images\a.png" once the prefix and the following
             ' backslash are cut.
-            If Strings.Left(pp, Len(ppp)) = ppp Then
+            If Strings.Left(pp, Len(ppp) + 1) = ppp & Path.DirectorySeparatorChar Then
                 pp = Strings.Right(Replace(pp, ppp, ""), Len(Replace(pp, ppp, "")) - 1)
             Else
                 ' Any other file is passed through GetMinPic1 and saved under its own name in the
                 ' images folder. Only that relative path is stored.
-                pp = Application.StartupPath & "/images/" : Pzz = Me.GetMinPic1(Image.FromFile(OpenFileDialog1.FileName))
-                Pzz.Save(pp & Path.GetFileName(OpenFileDialog1.FileName)) : Pzz = Nothing
+                Dim YuanTu As Image = Image.FromFile(OpenFileDialog1.FileName)
+                pp = Application.StartupPath & "/images/" : Pzz = Me.GetMinPic1(YuanTu)
+                Pzz.Save(pp & Path.GetFileName(OpenFileDialog1.FileName)) : Pzz.Dispose() : YuanTu.Dispose() : Pzz = Nothing
                 pp = "images/" & Path.GetFileName(OpenFileDialog1.FileName)
             End If
             ' The path goes to EditTextSub before the preview is built, so a preview failure below
@@ -192,11 +193,12 @@ Partial Public Class Form2
             Dim ppp As String = Application.StartupPath
             Dim pp As String = OpenFileDialog1.FileName
             If pp = "" Then Return
-            If Strings.Left(pp, Len(ppp)) = ppp Then
+            If Strings.Left(pp, Len(ppp) + 1) = ppp & Path.DirectorySeparatorChar Then
                 pp = Strings.Right(Replace(pp, ppp, ""), Len(Replace(pp, ppp, "")) - 1)
             Else
-                pp = Application.StartupPath & "/images/" : Pzz = Me.GetMinPic1(Image.FromFile(OpenFileDialog1.FileName))
-                Pzz.Save(pp & Path.GetFileName(OpenFileDialog1.FileName)) : Pzz = Nothing
+                Dim YuanTu As Image = Image.FromFile(OpenFileDialog1.FileName)
+                pp = Application.StartupPath & "/images/" : Pzz = Me.GetMinPic1(YuanTu)
+                Pzz.Save(pp & Path.GetFileName(OpenFileDialog1.FileName)) : Pzz.Dispose() : YuanTu.Dispose() : Pzz = Nothing
                 pp = "images/" & Path.GetFileName(OpenFileDialog1.FileName)
             End If
             Call EditTextSub(pp, "q83", 1)
@@ -221,7 +223,7 @@ Partial Public Class Form2
         Dim m1 As String = T84.Text
         If IsDBNull(m1) Then
             m1 = ""
-        ElseIf Not IsNumeric(m1) Then
+        ElseIf Not IsNumeric(m1) OrElse Math.Abs(CDbl(m1)) > Integer.MaxValue Then
             m1 = ""
         Else
             m1 = CInt(m1)
@@ -244,7 +246,7 @@ Partial Public Class Form2
         Dim m1 As String = T85.Text
         If IsDBNull(m1) Then
             m1 = ""
-        ElseIf Not IsNumeric(m1) Then
+        ElseIf Not IsNumeric(m1) OrElse Math.Abs(CDbl(m1)) > Integer.MaxValue Then
             m1 = ""
         Else
             m1 = CInt(m1)
@@ -267,7 +269,7 @@ Partial Public Class Form2
         Dim m1 As String = T86.Text
         If IsDBNull(m1) Then
             m1 = ""
-        ElseIf Not IsNumeric(m1) Then
+        ElseIf Not IsNumeric(m1) OrElse Math.Abs(CDbl(m1)) > Integer.MaxValue Then
             m1 = ""
         Else
             m1 = CInt(m1)
@@ -290,7 +292,7 @@ Partial Public Class Form2
         Dim m1 As String = T87.Text
         If IsDBNull(m1) Then
             m1 = ""
-        ElseIf Not IsNumeric(m1) Then
+        ElseIf Not IsNumeric(m1) OrElse Math.Abs(CDbl(m1)) > Integer.MaxValue Then
             m1 = ""
         Else
             m1 = CInt(m1)
@@ -458,7 +460,7 @@ Partial Public Class Form2
         Dim m1 As String = T91.Text
         If IsDBNull(m1) Then
             m1 = ""
-        ElseIf Not IsNumeric(m1) Then
+        ElseIf Not IsNumeric(m1) OrElse Math.Abs(CDbl(m1)) > Integer.MaxValue Then
             m1 = ""
         Else
             m1 = CInt(m1)
@@ -481,7 +483,7 @@ Partial Public Class Form2
         Dim m1 As String = T92.Text
         If IsDBNull(m1) Then
             m1 = ""
-        ElseIf Not IsNumeric(m1) Then
+        ElseIf Not IsNumeric(m1) OrElse Math.Abs(CDbl(m1)) > Integer.MaxValue Then
             m1 = ""
         Else
             m1 = CInt(m1)
@@ -520,7 +522,7 @@ Partial Public Class Form2
         Dim m1 As String = T95.Text
         If IsDBNull(m1) Then
             m1 = ""
-        ElseIf Not IsNumeric(m1) Then
+        ElseIf Not IsNumeric(m1) OrElse Math.Abs(CDbl(m1)) > Integer.MaxValue Then
             m1 = ""
         Else
             m1 = CInt(m1)
@@ -543,7 +545,7 @@ Partial Public Class Form2
         Dim m1 As String = T96.Text
         If IsDBNull(m1) Then
             m1 = ""
-        ElseIf Not IsNumeric(m1) Then
+        ElseIf Not IsNumeric(m1) OrElse Math.Abs(CDbl(m1)) > Integer.MaxValue Then
             m1 = ""
         Else
             m1 = CInt(m1)
@@ -582,7 +584,7 @@ Partial Public Class Form2
         Dim m1 As String = T99.Text
         If IsDBNull(m1) Then
             m1 = ""
-        ElseIf Not IsNumeric(m1) Then
+        ElseIf Not IsNumeric(m1) OrElse Math.Abs(CDbl(m1)) > Integer.MaxValue Then
             m1 = ""
         Else
             m1 = CInt(m1)
@@ -605,7 +607,7 @@ Partial Public Class Form2
         Dim m1 As String = T100.Text
         If IsDBNull(m1) Then
             m1 = ""
-        ElseIf Not IsNumeric(m1) Then
+        ElseIf Not IsNumeric(m1) OrElse Math.Abs(CDbl(m1)) > Integer.MaxValue Then
             m1 = ""
         Else
             m1 = CInt(m1)

@@ -16,14 +16,13 @@ Partial Public Class Form2
         If IsDBNull(TS) Then
             TS = ""
         Else
-            ' Empty or non-numeric text, such as "abc", is saved as an empty string rather than
-            ' rejected.
-            If IsNumeric(TS) = False Then
+            ' Empty or non-numeric text, such as "abc", and a number outside the Integer range are
+            ' saved as an empty string rather than rejected.
+            If IsNumeric(TS) = False OrElse Math.Abs(CDbl(TS)) > Integer.MaxValue Then
                 TS = ""
             Else
                 ' CInt rounds to the nearest integer, with halves going to the even one. "12.6" is
-                ' stored as 13, "2.5" as 2 and "3.5" as 4. Text that IsNumeric accepts but that
-                ' lies outside the Integer range makes CInt throw, and nothing here catches it.
+                ' stored as 13, "2.5" as 2 and "3.5" as 4.
                 TS = CInt(TS)
             End If
         End If
@@ -50,7 +49,7 @@ Partial Public Class Form2
         If IsDBNull(TS) Then
             TS = ""
         Else
-            If IsNumeric(TS) = False Then
+            If IsNumeric(TS) = False OrElse Math.Abs(CDbl(TS)) > Integer.MaxValue Then
                 TS = ""
             Else
                 TS = CInt(TS)
@@ -247,8 +246,11 @@ Partial Public Class Form2
                 ' original name, replacing any file of that name there. A failure here lands in
                 ' the outer Catch, which asks the user to close the draw display and retry.
                 h = Application.StartupPath + "/images/"
-                Dim Pzz As Image = GetMinPic1(Image.FromFile(OpenFileDialog1.FileName))
+                Dim YuanTu As Image = Image.FromFile(OpenFileDialog1.FileName)
+                Dim Pzz As Image = GetMinPic1(YuanTu)
                 Pzz.Save(h + Path.GetFileName(OpenFileDialog1.FileName))
+                Pzz.Dispose()
+                YuanTu.Dispose()
                 Pzz = Nothing
                 T = "images/" + Path.GetFileName(OpenFileDialog1.FileName)
             End If
@@ -282,7 +284,7 @@ Partial Public Class Form2
         If IsDBNull(TS) Then
             TS = ""
         Else
-            If IsNumeric(TS) = False Then
+            If IsNumeric(TS) = False OrElse Math.Abs(CDbl(TS)) > Integer.MaxValue Then
                 TS = ""
             Else
                 TS = CInt(TS)
@@ -306,7 +308,7 @@ Partial Public Class Form2
         If IsDBNull(TS) Then
             TS = ""
         Else
-            If IsNumeric(TS) = False Then
+            If IsNumeric(TS) = False OrElse Math.Abs(CDbl(TS)) > Integer.MaxValue Then
                 TS = ""
             Else
                 TS = CInt(TS)
@@ -330,7 +332,7 @@ Partial Public Class Form2
         If IsDBNull(TS) Then
             TS = ""
         Else
-            If IsNumeric(TS) = False Then
+            If IsNumeric(TS) = False OrElse Math.Abs(CDbl(TS)) > Integer.MaxValue Then
                 TS = ""
             Else
                 TS = CInt(TS)
@@ -359,7 +361,7 @@ Partial Public Class Form2
             If TS = "c" Then
                 TS = "c"
             Else
-                If IsNumeric(TS) = False Then
+                If IsNumeric(TS) = False OrElse Math.Abs(CDbl(TS)) > Integer.MaxValue Then
                     TS = ""
                 Else
                     TS = CInt(TS)
@@ -387,7 +389,7 @@ Partial Public Class Form2
             If filename = "" Then Exit Sub
             ' Left compares the raw path prefix. A file under the program folder is stored by its
             ' relative path without copying, so C:\App\sound\a.wav becomes sound\a.wav.
-            If Microsoft.VisualBasic.Left(filename, Len(mydir)) = mydir Then
+            If Microsoft.VisualBasic.Left(filename, Len(mydir) + 1) = mydir & Path.DirectorySeparatorChar Then
                 T = Microsoft.VisualBasic.Right(Replace(filename, mydir, ""), Len(Replace(filename, mydir, "")) - 1)
             Else
                 ' Files from elsewhere are copied into the sound folder, overwriting a file of the
@@ -395,12 +397,12 @@ Partial Public Class Form2
                 File.Copy(filename, Application.StartupPath + "/sound/" + Path.GetFileName(OpenFileDialog1.FileName), True)
                 T = "sound/" + Path.GetFileName(OpenFileDialog1.FileName)
             End If
-            ' The path is saved before the sound plays, so an exception from PlayFile, swallowed
-            ' by the empty Catch, leaves the saved setting in place.
+            ' The path is saved before the sound plays, so an exception from PlayFile, shown by
+            ' the Catch, leaves the saved setting in place.
             EditTextSub(T, "q108", 1)
             PlayFile(T)
         Catch ex As Exception
-
+            MsgBox(ex.Message & vbCrLf & "请关闭抽奖界面后重试。" & vbCrLf & vbCrLf & LianXi)
         End Try
     End Sub
     Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
@@ -476,7 +478,7 @@ Partial Public Class Form2
         If IsDBNull(TS) Then
             TS = ""
         Else
-            If IsNumeric(TS) = False Then
+            If IsNumeric(TS) = False OrElse Math.Abs(CDbl(TS)) > Integer.MaxValue Then
                 TS = ""
             Else
                 TS = CInt(TS)
@@ -500,7 +502,7 @@ Partial Public Class Form2
         If IsDBNull(TS) Then
             TS = ""
         Else
-            If IsNumeric(TS) = False Then
+            If IsNumeric(TS) = False OrElse Math.Abs(CDbl(TS)) > Integer.MaxValue Then
                 TS = ""
             Else
                 TS = CInt(TS)
@@ -582,14 +584,17 @@ Partial Public Class Form2
             Dim mydir As String = Application.StartupPath
             Dim filename As String = OpenFileDialog1.FileName
             If filename = "" Then Exit Sub
-            If Microsoft.VisualBasic.Left(filename, Len(mydir)) = mydir Then
+            If Microsoft.VisualBasic.Left(filename, Len(mydir) + 1) = mydir & Path.DirectorySeparatorChar Then
                 T = Microsoft.VisualBasic.Right(Replace(filename, mydir, ""), Len(Replace(filename, mydir, "")) - 1)
             Else
                 ' T briefly holds the absolute images folder here, before it is replaced by the
                 ' relative path that ends up in T134.
                 T = Application.StartupPath + "/images/"
-                Pzz = GetMinPic(Image.FromFile(OpenFileDialog1.FileName))
+                Dim YuanTu As Image = Image.FromFile(OpenFileDialog1.FileName)
+                Pzz = GetMinPic(YuanTu)
                 Pzz.Save(T + Path.GetFileName(OpenFileDialog1.FileName))
+                Pzz.Dispose()
+                YuanTu.Dispose()
                 Pzz = Nothing
                 T = "images/" + Path.GetFileName(OpenFileDialog1.FileName)
             End If
@@ -608,12 +613,15 @@ Partial Public Class Form2
             Dim mydir As String = Application.StartupPath
             Dim filename As String = OpenFileDialog1.FileName
             If filename = "" Then Exit Sub
-            If Microsoft.VisualBasic.Left(filename, Len(mydir)) = mydir Then
+            If Microsoft.VisualBasic.Left(filename, Len(mydir) + 1) = mydir & Path.DirectorySeparatorChar Then
                 T = Microsoft.VisualBasic.Right(Replace(filename, mydir, ""), Len(Replace(filename, mydir, "")) - 1)
             Else
                 T = Application.StartupPath + "/images/"
-                Pzz = GetMinPic(Image.FromFile(OpenFileDialog1.FileName))
+                Dim YuanTu As Image = Image.FromFile(OpenFileDialog1.FileName)
+                Pzz = GetMinPic(YuanTu)
                 Pzz.Save(T + Path.GetFileName(OpenFileDialog1.FileName))
+                Pzz.Dispose()
+                YuanTu.Dispose()
                 Pzz = Nothing
                 T = "images/" + Path.GetFileName(OpenFileDialog1.FileName)
             End If
@@ -624,23 +632,26 @@ Partial Public Class Form2
         End Try
     End Sub
     Private Sub Button19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button19.Click
-        OpenFileDialog1.FileName = ""
-        OpenFileDialog1.Filter = "Wav　文件(*.wav)|*.wav"
-        OpenFileDialog1.ShowDialog()
-        Dim T As String
-        Dim mydir As String = Application.StartupPath
-        Dim filename As String = OpenFileDialog1.FileName
-        ' This handler has no Try, so a failed copy or a playback error is not caught here.
-        If filename = "" Then Exit Sub
-        If Microsoft.VisualBasic.Left(filename, Len(mydir)) = mydir Then
-            T = Microsoft.VisualBasic.Right(Replace(filename, mydir, ""), Len(Replace(filename, mydir, "")) - 1)
-        Else
-            File.Copy(filename, Application.StartupPath + "/sound/" + Path.GetFileName(OpenFileDialog1.FileName), True)
-            T = "sound/" + Path.GetFileName(OpenFileDialog1.FileName)
-        End If
-        ' Assigning T136.Text raises T136_TextChanged, which writes q136 before the sound plays.
-        T136.Text = T
-        PlayFile(T136.Text)
+        Try
+            OpenFileDialog1.FileName = ""
+            OpenFileDialog1.Filter = "Wav　文件(*.wav)|*.wav"
+            OpenFileDialog1.ShowDialog()
+            Dim T As String
+            Dim mydir As String = Application.StartupPath
+            Dim filename As String = OpenFileDialog1.FileName
+            If filename = "" Then Exit Sub
+            If Microsoft.VisualBasic.Left(filename, Len(mydir) + 1) = mydir & Path.DirectorySeparatorChar Then
+                T = Microsoft.VisualBasic.Right(Replace(filename, mydir, ""), Len(Replace(filename, mydir, "")) - 1)
+            Else
+                File.Copy(filename, Application.StartupPath + "/sound/" + Path.GetFileName(OpenFileDialog1.FileName), True)
+                T = "sound/" + Path.GetFileName(OpenFileDialog1.FileName)
+            End If
+            ' Assigning T136.Text raises T136_TextChanged, which writes q136 before the sound plays.
+            T136.Text = T
+            PlayFile(T136.Text)
+        Catch ex As Exception
+            MsgBox(ex.Message & vbCrLf & "请关闭抽奖界面后重试。" & vbCrLf & vbCrLf & LianXi)
+        End Try
     End Sub
     Private Sub Button21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button21.Click
         Try
@@ -651,12 +662,15 @@ Partial Public Class Form2
             Dim mydir As String = Application.StartupPath
             Dim filename As String = OpenFileDialog1.FileName
             If filename = "" Then Exit Sub
-            If Microsoft.VisualBasic.Left(filename, Len(mydir)) = mydir Then
+            If Microsoft.VisualBasic.Left(filename, Len(mydir) + 1) = mydir & Path.DirectorySeparatorChar Then
                 T = Microsoft.VisualBasic.Right(Replace(filename, mydir, ""), Len(Replace(filename, mydir, "")) - 1)
             Else
                 T = Application.StartupPath + "/images/"
-                Pzz = GetMinPic(Image.FromFile(OpenFileDialog1.FileName))
+                Dim YuanTu As Image = Image.FromFile(OpenFileDialog1.FileName)
+                Pzz = GetMinPic(YuanTu)
                 Pzz.Save(T + Path.GetFileName(OpenFileDialog1.FileName))
+                Pzz.Dispose()
+                YuanTu.Dispose()
                 Pzz = Nothing
                 T = "images/" + Path.GetFileName(OpenFileDialog1.FileName)
             End If

@@ -37,6 +37,12 @@ Public Class Form2RowsTest
         Assert.Equal("6", f2.Panel1.Controls("JX2_" & id).Text)
         f2.Panel1.Controls("JX1_" & id).Text = "特等奖"
         Assert.Equal("特等奖", Scalar("select Q1 from jiangxiang where Q0=" & id))
+        ' A cancelled sound pick leaves no connection to the database open.
+        Dim KaiZhe = Function() Directory.GetFileSystemEntries("/proc/self/fd").Length
+        Dim Qian As Integer = KaiZhe()
+        Answer("Cancel")
+        Raise(f2.Panel1.Controls("JX3_" & id), "OnClick")
+        Assert.Equal(Qian, KaiZhe())
         Answer()
         CType(f2.Panel1.Controls("JXDel_" & id), Button).PerformClick()
         Assert.Equal(5L, Count("jiangxiang"))

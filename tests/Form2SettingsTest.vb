@@ -32,6 +32,9 @@ Public Class Form2SettingsTest
         f2.T13.Checked = False
         f2.T144.SelectedItem = "剩余"
         Assert.Equal("4", f2.T14.Text)
+        ' A whole number beyond the Integer range is cleared and saved empty, as text that is no number.
+        f2.T54.Text = "99999999999"
+        Assert.Equal({"", ""}, {f2.T54.Text, Q("Q54")})
         Assert.Equal({"4", "", "新标题", "0", "1", "剩余"}, {Q("Q14"), Q("Q15"), Q("Q20"), Q("Q22"), Q("Q13"), Q("Q144")})
         Assert.True(f2.T42.Enabled)
         f2.T22.Checked = False
