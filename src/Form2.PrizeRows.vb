@@ -13,14 +13,14 @@ Partial Public Class Form2
             Dim Width As Integer
             Dim Height As Integer
             If MaxPic.Height > MaxPic.Width Then
-                ' The short side is scaled as if the long side were 2560, and the long side
-                ' becomes Int_SmallSize. For a 2560x5120 image, Width is 2560/(5120/2560) = 1280.
+                ' The short side is scaled by the same factor that brings the long side to
+                ' Int_SmallSize. For a 2560x5120 image, Width is 2560/(5120/2560) = 1280.
                 ' The Double result is rounded into the Integer.
-                Width = MaxPic.Width / (MaxPic.Height / 2560)
+                Width = MaxPic.Width / (MaxPic.Height / Int_SmallSize)
                 Height = Int_SmallSize
             Else
                 Width = Int_SmallSize
-                Height = MaxPic.Height / (MaxPic.Width / 2560)
+                Height = MaxPic.Height / (MaxPic.Width / Int_SmallSize)
             End If
             SmallPic = New Bitmap(MaxPic, New Size(Width, Height))
             Return SmallPic
@@ -32,7 +32,7 @@ Partial Public Class Form2
     End Function
 
     ''' <summary>
-    ''' This is the same shrink as GetMinPic, but against Int_SmallSize1 with 500 as the ratio base.
+    ''' This is the same shrink as GetMinPic, but against Int_SmallSize1 (500).
     ''' A 1000x750 image gets Height 750/(1000/500) = 375.
     ''' </summary>
     Private Function GetMinPic1(ByVal MaxPic As Image) As Image
@@ -43,11 +43,11 @@ Partial Public Class Form2
             Dim Width As Integer
             Dim Height As Integer
             If MaxPic.Height > MaxPic.Width Then
-                Width = MaxPic.Width / (MaxPic.Height / 500)
+                Width = MaxPic.Width / (MaxPic.Height / Int_SmallSize1)
                 Height = Int_SmallSize1
             Else
                 Width = Int_SmallSize1
-                Height = MaxPic.Height / (MaxPic.Width / 500)
+                Height = MaxPic.Height / (MaxPic.Width / Int_SmallSize1)
             End If
             SmallPic = New Bitmap(MaxPic, New Size(Width, Height))
             Return SmallPic
