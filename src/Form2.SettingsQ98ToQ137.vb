@@ -407,14 +407,14 @@ Partial Public Class Form2
     End Sub
     Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
         Panel1.Controls.Clear()
-        ReStar()
+        TongBuShuLiang()
         ShowJX()
     End Sub
     ''' <summary>
     ''' Resets the count of all prizes at once. Button14 calls it between clearing Panel1 and
     ''' rebuilding it with ShowJX.
     ''' </summary>
-    Sub ReStar()
+    Sub TongBuShuLiang()
         Dim conn As New OleDb.OleDbConnection
         conn.ConnectionString = DB_CnStr()
         conn.Open()
