@@ -293,21 +293,21 @@ Partial Public Class Form2
                         ' With fewer than ten fields, the indexing throws before anything is
                         ' assigned, so the catch below leaves B21 unchanged. Fields after the
                         ' tenth are ignored.
-                        Dim test1() As Object = Split(qd("Q21"), ",")
+                        Dim ZiDuan() As Object = Split(qd("Q21"), ",")
 
-                        Dim YanSe As String = test1(0)   '（颜色   a,Arial,20,0,1,0,0,0,0,0  ）
-                        Dim ZiTi As String = test1(1)
-                        Dim DaXiao As String = test1(2)
-                        Dim FanWei As String = test1(3)
-                        Dim SuShe As String = test1(4)
-                        Dim a1 As String = test1(5)
-                        Dim Q21s_B1 As String = test1(6)
+                        Dim YanSe As String = ZiDuan(0)   '（颜色   a,Arial,20,0,1,0,0,0,0,0  ）
+                        Dim ZiTi As String = ZiDuan(1)
+                        Dim DaXiao As String = ZiDuan(2)
+                        Dim DanWei As String = ZiDuan(3)
+                        Dim ZiFuJi As String = ZiDuan(4)
+                        Dim ShuPai As String = ZiDuan(5)
+                        Dim JiaCu As String = ZiDuan(6)
 
-                        Dim Q21s_I1 As String = test1(7)
+                        Dim XieTi As String = ZiDuan(7)
 
-                        Dim Q21s_U1 As String = test1(8)
+                        Dim XiaHuaXian As String = ZiDuan(8)
 
-                        Dim Q21s_S1 As String = test1(9)
+                        Dim ShanChuXian As String = ZiDuan(9)
 
                         ' FromHtml accepts "#RRGGBB" and named colours. The colour is applied
                         ' before the font is built. A family that is not installed, a bad size or
@@ -322,31 +322,31 @@ Partial Public Class Form2
 
                         ' Each flag is compared as a number, so "1" and "1.0" both count and any
                         ' other number does not. Non-numeric text throws into the catch below.
-                        If Q21s_B1 = 1.0 Then
+                        If JiaCu = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Bold
                         End If
 
-                        If Q21s_I1 = 1.0 Then
+                        If XieTi = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Italic
                         End If
 
-                        If Q21s_U1 = 1.0 Then
+                        If XiaHuaXian = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Underline
                         End If
 
-                        If Q21s_S1 = 1.0 Then
+                        If ShanChuXian = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Strikeout
                         End If
 
                         ' The text converts to the GraphicsUnit enum: 3 is Point, 2 is Pixel and 0
                         ' is World.
-                        Dim myGraphicsUnit1 As GraphicsUnit = FanWei
+                        Dim myGraphicsUnit1 As GraphicsUnit = DanWei
 
-                        ' SuShe becomes the character-set byte and a1 the vertical-font Boolean,
+                        ' ZiFuJi becomes the character-set byte and ShuPai the vertical-font Boolean,
                         ' where "0" gives False. For example, "#FF0000,Arial,20,3,134,0,1,0,0,0"
                         ' gives red Arial 20-point bold, with the same character-set value the
                         ' defaults use.
-                        B21.Font = New Font(myFontFamily1, DaXiao, myFontStyle1, myGraphicsUnit1, SuShe, a1)
+                        B21.Font = New Font(myFontFamily1, DaXiao, myFontStyle1, myGraphicsUnit1, ZiFuJi, ShuPai)
 
 
                     End If
@@ -396,21 +396,21 @@ QQ2:        If IsDBNull(qd("Q22")) Then
                         B8.Font = New Font("宋体", 42, FontStyle.Bold, GraphicsUnit.Point, 134)
                         GoTo QQ3
                     Else
-                        Dim test1() As Object = Split(qd("Q8"), ",")
+                        Dim ZiDuan() As Object = Split(qd("Q8"), ",")
 
-                        Dim YanSe As String = test1(0)   '（颜色   a,Arial,20,0,1,0,0,0,0,0  ）
-                        Dim ZiTi As String = test1(1)
-                        Dim DaXiao As String = test1(2)
-                        Dim FanWei As String = test1(3)
-                        Dim SuShe As String = test1(4)
-                        Dim a1 As String = test1(5)
-                        Dim Q21s_B1 As String = test1(6)
+                        Dim YanSe As String = ZiDuan(0)   '（颜色   a,Arial,20,0,1,0,0,0,0,0  ）
+                        Dim ZiTi As String = ZiDuan(1)
+                        Dim DaXiao As String = ZiDuan(2)
+                        Dim DanWei As String = ZiDuan(3)
+                        Dim ZiFuJi As String = ZiDuan(4)
+                        Dim ShuPai As String = ZiDuan(5)
+                        Dim JiaCu As String = ZiDuan(6)
 
-                        Dim Q21s_I1 As String = test1(7)
+                        Dim XieTi As String = ZiDuan(7)
 
-                        Dim Q21s_U1 As String = test1(8)
+                        Dim XiaHuaXian As String = ZiDuan(8)
 
-                        Dim Q21s_S1 As String = test1(9)
+                        Dim ShanChuXian As String = ZiDuan(9)
 
                         Dim Yses1 As Color = ColorTranslator.FromHtml(YanSe)
 
@@ -420,25 +420,25 @@ QQ2:        If IsDBNull(qd("Q22")) Then
                         Dim myFontStyle1 As FontStyle = FontStyle.Regular
 
 
-                        If Q21s_B1 = 1.0 Then
+                        If JiaCu = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Bold
                         End If
 
-                        If Q21s_I1 = 1.0 Then
+                        If XieTi = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Italic
                         End If
 
-                        If Q21s_U1 = 1.0 Then
+                        If XiaHuaXian = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Underline
                         End If
 
-                        If Q21s_S1 = 1.0 Then
+                        If ShanChuXian = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Strikeout
                         End If
 
-                        Dim myGraphicsUnit1 As GraphicsUnit = FanWei
+                        Dim myGraphicsUnit1 As GraphicsUnit = DanWei
 
-                        B8.Font = New Font(myFontFamily1, DaXiao, myFontStyle1, myGraphicsUnit1, SuShe, a1)
+                        B8.Font = New Font(myFontFamily1, DaXiao, myFontStyle1, myGraphicsUnit1, ZiFuJi, ShuPai)
 
 
                     End If
@@ -461,21 +461,21 @@ QQ3:
                         B26.Font = New Font("宋体", 42, FontStyle.Bold, GraphicsUnit.Point, 134)
                         GoTo QQ4
                     Else
-                        Dim test1() As Object = Split(qd("Q26"), ",")
+                        Dim ZiDuan() As Object = Split(qd("Q26"), ",")
 
-                        Dim YanSe As String = test1(0)   '（颜色   a,Arial,20,0,1,0,0,0,0,0  ）
-                        Dim ZiTi As String = test1(1)
-                        Dim DaXiao As String = test1(2)
-                        Dim FanWei As String = test1(3)
-                        Dim SuShe As String = test1(4)
-                        Dim a1 As String = test1(5)
-                        Dim Q21s_B1 As String = test1(6)
+                        Dim YanSe As String = ZiDuan(0)   '（颜色   a,Arial,20,0,1,0,0,0,0,0  ）
+                        Dim ZiTi As String = ZiDuan(1)
+                        Dim DaXiao As String = ZiDuan(2)
+                        Dim DanWei As String = ZiDuan(3)
+                        Dim ZiFuJi As String = ZiDuan(4)
+                        Dim ShuPai As String = ZiDuan(5)
+                        Dim JiaCu As String = ZiDuan(6)
 
-                        Dim Q21s_I1 As String = test1(7)
+                        Dim XieTi As String = ZiDuan(7)
 
-                        Dim Q21s_U1 As String = test1(8)
+                        Dim XiaHuaXian As String = ZiDuan(8)
 
-                        Dim Q21s_S1 As String = test1(9)
+                        Dim ShanChuXian As String = ZiDuan(9)
 
 
                         Dim Yses1 As Color = ColorTranslator.FromHtml(YanSe)
@@ -487,25 +487,25 @@ QQ3:
                         Dim myFontStyle1 As FontStyle = FontStyle.Regular
 
 
-                        If Q21s_B1 = 1.0 Then
+                        If JiaCu = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Bold
                         End If
 
-                        If Q21s_I1 = 1.0 Then
+                        If XieTi = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Italic
                         End If
 
-                        If Q21s_U1 = 1.0 Then
+                        If XiaHuaXian = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Underline
                         End If
 
-                        If Q21s_S1 = 1.0 Then
+                        If ShanChuXian = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Strikeout
                         End If
 
-                        Dim myGraphicsUnit1 As GraphicsUnit = FanWei
+                        Dim myGraphicsUnit1 As GraphicsUnit = DanWei
 
-                        B26.Font = New Font(myFontFamily1, DaXiao, myFontStyle1, myGraphicsUnit1, SuShe, a1)
+                        B26.Font = New Font(myFontFamily1, DaXiao, myFontStyle1, myGraphicsUnit1, ZiFuJi, ShuPai)
 
 
                     End If
@@ -868,21 +868,21 @@ QQ4:        If IsDBNull(qd("Q27")) Then
                         T64.Font = New Font("宋体", 42, FontStyle.Bold, GraphicsUnit.Point, 134)
                         GoTo QQ5
                     Else
-                        Dim test1() As Object = Split(qd("Q64"), ",")
+                        Dim ZiDuan() As Object = Split(qd("Q64"), ",")
 
-                        Dim YanSe As String = test1(0)   '（颜色   a,Arial,20,0,1,0,0,0,0,0  ）
-                        Dim ZiTi As String = test1(1)
-                        Dim DaXiao As String = test1(2)
-                        Dim FanWei As String = test1(3)
-                        Dim SuShe As String = test1(4)
-                        Dim a1 As String = test1(5)
-                        Dim Q21s_B1 As String = test1(6)
+                        Dim YanSe As String = ZiDuan(0)   '（颜色   a,Arial,20,0,1,0,0,0,0,0  ）
+                        Dim ZiTi As String = ZiDuan(1)
+                        Dim DaXiao As String = ZiDuan(2)
+                        Dim DanWei As String = ZiDuan(3)
+                        Dim ZiFuJi As String = ZiDuan(4)
+                        Dim ShuPai As String = ZiDuan(5)
+                        Dim JiaCu As String = ZiDuan(6)
 
-                        Dim Q21s_I1 As String = test1(7)
+                        Dim XieTi As String = ZiDuan(7)
 
-                        Dim Q21s_U1 As String = test1(8)
+                        Dim XiaHuaXian As String = ZiDuan(8)
 
-                        Dim Q21s_S1 As String = test1(9)
+                        Dim ShanChuXian As String = ZiDuan(9)
 
                         Dim Yses1 As Color = ColorTranslator.FromHtml(YanSe)
 
@@ -893,25 +893,25 @@ QQ4:        If IsDBNull(qd("Q27")) Then
                         Dim myFontStyle1 As FontStyle = FontStyle.Regular
 
 
-                        If Q21s_B1 = 1.0 Then
+                        If JiaCu = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Bold
                         End If
 
-                        If Q21s_I1 = 1.0 Then
+                        If XieTi = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Italic
                         End If
 
-                        If Q21s_U1 = 1.0 Then
+                        If XiaHuaXian = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Underline
                         End If
 
-                        If Q21s_S1 = 1.0 Then
+                        If ShanChuXian = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Strikeout
                         End If
 
-                        Dim myGraphicsUnit1 As GraphicsUnit = FanWei
+                        Dim myGraphicsUnit1 As GraphicsUnit = DanWei
 
-                        T64.Font = New Font(myFontFamily1, DaXiao, myFontStyle1, myGraphicsUnit1, SuShe, a1)
+                        T64.Font = New Font(myFontFamily1, DaXiao, myFontStyle1, myGraphicsUnit1, ZiFuJi, ShuPai)
 
 
                     End If
@@ -1164,21 +1164,21 @@ QQ5:        If IsDBNull(qd("Q65")) Then
                         T90.Font = New Font("宋体", 42, FontStyle.Bold, GraphicsUnit.Point, 134)
                         GoTo QQ6
                     Else
-                        Dim test1() As Object = Split(qd("Q90"), ",")
+                        Dim ZiDuan() As Object = Split(qd("Q90"), ",")
 
-                        Dim YanSe As String = test1(0)   '（颜色   a,Arial,20,0,1,0,0,0,0,0  ）
-                        Dim ZiTi As String = test1(1)
-                        Dim DaXiao As String = test1(2)
-                        Dim FanWei As String = test1(3)
-                        Dim SuShe As String = test1(4)
-                        Dim a1 As String = test1(5)
-                        Dim Q21s_B1 As String = test1(6)
+                        Dim YanSe As String = ZiDuan(0)   '（颜色   a,Arial,20,0,1,0,0,0,0,0  ）
+                        Dim ZiTi As String = ZiDuan(1)
+                        Dim DaXiao As String = ZiDuan(2)
+                        Dim DanWei As String = ZiDuan(3)
+                        Dim ZiFuJi As String = ZiDuan(4)
+                        Dim ShuPai As String = ZiDuan(5)
+                        Dim JiaCu As String = ZiDuan(6)
 
-                        Dim Q21s_I1 As String = test1(7)
+                        Dim XieTi As String = ZiDuan(7)
 
-                        Dim Q21s_U1 As String = test1(8)
+                        Dim XiaHuaXian As String = ZiDuan(8)
 
-                        Dim Q21s_S1 As String = test1(9)
+                        Dim ShanChuXian As String = ZiDuan(9)
 
                         Dim Yses1 As Color = ColorTranslator.FromHtml(YanSe)
 
@@ -1189,25 +1189,25 @@ QQ5:        If IsDBNull(qd("Q65")) Then
                         Dim myFontStyle1 As FontStyle = FontStyle.Regular
 
 
-                        If Q21s_B1 = 1.0 Then
+                        If JiaCu = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Bold
                         End If
 
-                        If Q21s_I1 = 1.0 Then
+                        If XieTi = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Italic
                         End If
 
-                        If Q21s_U1 = 1.0 Then
+                        If XiaHuaXian = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Underline
                         End If
 
-                        If Q21s_S1 = 1.0 Then
+                        If ShanChuXian = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Strikeout
                         End If
 
-                        Dim myGraphicsUnit1 As GraphicsUnit = FanWei
+                        Dim myGraphicsUnit1 As GraphicsUnit = DanWei
 
-                        T90.Font = New Font(myFontFamily1, DaXiao, myFontStyle1, myGraphicsUnit1, SuShe, a1)
+                        T90.Font = New Font(myFontFamily1, DaXiao, myFontStyle1, myGraphicsUnit1, ZiFuJi, ShuPai)
 
 
                     End If
@@ -1250,21 +1250,21 @@ QQ6:        If IsDBNull(qd("Q91")) Then
                         T94.Font = New Font("宋体", 42, FontStyle.Bold, GraphicsUnit.Point, 134)
                         GoTo QQ7
                     Else
-                        Dim test1() As Object = Split(qd("Q94"), ",")
+                        Dim ZiDuan() As Object = Split(qd("Q94"), ",")
 
-                        Dim YanSe As String = test1(0)   '（颜色   a,Arial,20,0,1,0,0,0,0,0  ）
-                        Dim ZiTi As String = test1(1)
-                        Dim DaXiao As String = test1(2)
-                        Dim FanWei As String = test1(3)
-                        Dim SuShe As String = test1(4)
-                        Dim a1 As String = test1(5)
-                        Dim Q21s_B1 As String = test1(6)
+                        Dim YanSe As String = ZiDuan(0)   '（颜色   a,Arial,20,0,1,0,0,0,0,0  ）
+                        Dim ZiTi As String = ZiDuan(1)
+                        Dim DaXiao As String = ZiDuan(2)
+                        Dim DanWei As String = ZiDuan(3)
+                        Dim ZiFuJi As String = ZiDuan(4)
+                        Dim ShuPai As String = ZiDuan(5)
+                        Dim JiaCu As String = ZiDuan(6)
 
-                        Dim Q21s_I1 As String = test1(7)
+                        Dim XieTi As String = ZiDuan(7)
 
-                        Dim Q21s_U1 As String = test1(8)
+                        Dim XiaHuaXian As String = ZiDuan(8)
 
-                        Dim Q21s_S1 As String = test1(9)
+                        Dim ShanChuXian As String = ZiDuan(9)
 
                         Dim Yses1 As Color = ColorTranslator.FromHtml(YanSe)
 
@@ -1275,25 +1275,25 @@ QQ6:        If IsDBNull(qd("Q91")) Then
                         Dim myFontStyle1 As FontStyle = FontStyle.Regular
 
 
-                        If Q21s_B1 = 1.0 Then
+                        If JiaCu = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Bold
                         End If
 
-                        If Q21s_I1 = 1.0 Then
+                        If XieTi = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Italic
                         End If
 
-                        If Q21s_U1 = 1.0 Then
+                        If XiaHuaXian = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Underline
                         End If
 
-                        If Q21s_S1 = 1.0 Then
+                        If ShanChuXian = 1.0 Then
                             myFontStyle1 = myFontStyle1 Or FontStyle.Strikeout
                         End If
 
-                        Dim myGraphicsUnit1 As GraphicsUnit = FanWei
+                        Dim myGraphicsUnit1 As GraphicsUnit = DanWei
 
-                        T94.Font = New Font(myFontFamily1, DaXiao, myFontStyle1, myGraphicsUnit1, SuShe, a1)
+                        T94.Font = New Font(myFontFamily1, DaXiao, myFontStyle1, myGraphicsUnit1, ZiFuJi, ShuPai)
 
 
                     End If

@@ -15,17 +15,17 @@ Module ZiTi
                 Kj.ForeColor = Color.Black
                 Kj.Font = New Font("宋体", 42, FontStyle.Bold, GraphicsUnit.Point, 134)
             Else
-                Dim test1() As Object = Split(Zhi, ",")
-                Dim S1 As String = test1(9)
+                Dim ZiDuan() As Object = Split(Zhi, ",")
+                Dim ShanChuXian As String = ZiDuan(9)
                 Dim myFontStyle1 As FontStyle = FontStyle.Regular
-                If test1(6) = 1.0 Then myFontStyle1 = myFontStyle1 Or FontStyle.Bold
-                If test1(7) = 1.0 Then myFontStyle1 = myFontStyle1 Or FontStyle.Italic
-                If test1(8) = 1.0 Then myFontStyle1 = myFontStyle1 Or FontStyle.Underline
-                If S1 = 1.0 Then myFontStyle1 = myFontStyle1 Or FontStyle.Strikeout
-                Dim ZiTiMing As String = test1(1), DaXiao As String = test1(2), FanWei As String = test1(3), SuShe As String = test1(4), a1 As String = test1(5)
-                Dim myGraphicsUnit1 As GraphicsUnit = FanWei
-                Kj.ForeColor = ColorTranslator.FromHtml(test1(0))
-                Kj.Font = New Font(New FontFamily(ZiTiMing), DaXiao, myFontStyle1, myGraphicsUnit1, SuShe, a1)
+                If ZiDuan(6) = 1.0 Then myFontStyle1 = myFontStyle1 Or FontStyle.Bold
+                If ZiDuan(7) = 1.0 Then myFontStyle1 = myFontStyle1 Or FontStyle.Italic
+                If ZiDuan(8) = 1.0 Then myFontStyle1 = myFontStyle1 Or FontStyle.Underline
+                If ShanChuXian = 1.0 Then myFontStyle1 = myFontStyle1 Or FontStyle.Strikeout
+                Dim ZiTiMing As String = ZiDuan(1), DaXiao As String = ZiDuan(2), DanWei As String = ZiDuan(3), ZiFuJi As String = ZiDuan(4), ShuPai As String = ZiDuan(5)
+                Dim myGraphicsUnit1 As GraphicsUnit = DanWei
+                Kj.ForeColor = ColorTranslator.FromHtml(ZiDuan(0))
+                Kj.Font = New Font(New FontFamily(ZiTiMing), DaXiao, myFontStyle1, myGraphicsUnit1, ZiFuJi, ShuPai)
             End If
         Catch ex As Exception
         End Try
