@@ -34,7 +34,6 @@ Partial Public Class Form2
                 sender.text = CInt(sender.text)
             End If
 
-            cmd = New OleDb.OleDbCommand
             updateStr = "update jiangxiang set [q4]=" & num & " where [q0]=" & str(1) & ""
             cmd = New OleDb.OleDbCommand(updateStr, conn)
             cmd.ExecuteNonQuery()
@@ -68,7 +67,6 @@ Partial Public Class Form2
                 sender.text = CInt(sender.text)
             End If
 
-            cmd = New OleDb.OleDbCommand
             updateStr = "update jiangxiang set [q5]=" & num & " where [q0]=" & str(1) & ""
             cmd = New OleDb.OleDbCommand(updateStr, conn)
             cmd.ExecuteNonQuery()
@@ -102,7 +100,6 @@ Partial Public Class Form2
 
             conn.Open()
 
-            cmd = New OleDb.OleDbCommand
             ' The name goes in as a parameter, so quotes in it cannot break the statement. Only
             ' the key is concatenated.
             updateStr = "update jiangxiang set [q6]=? where [q0]=" & str(1) & ""
@@ -138,7 +135,6 @@ Partial Public Class Form2
                 sender.text = CInt(sender.text)
             End If
 
-            cmd = New OleDb.OleDbCommand
             updateStr = "update jiangxiang set [q8]=" & num & " where [q0]=" & str(1) & ""
             cmd = New OleDb.OleDbCommand(updateStr, conn)
             cmd.ExecuteNonQuery()
@@ -160,7 +156,6 @@ Partial Public Class Form2
             conn.Open()
 
             '删除记录
-            cmd = New OleDb.OleDbCommand
             Dim s As String = "delete * from jiangxiang where [q0]=" & str(1) & ""
             cmd = New OleDb.OleDbCommand(s, conn)
             cmd.ExecuteNonQuery()
@@ -178,9 +173,8 @@ Partial Public Class Form2
     End Sub
     Public Sub BuJiangShowJX()
         Dim conn As New OleDb.OleDbConnection
-        Dim adp As New OleDb.OleDbDataAdapter
+        Dim adp As OleDb.OleDbDataAdapter
         Dim cmd As OleDb.OleDbCommand
-        Dim dr As System.Data.DataRow
         Dim ds As New DataSet  '创建记录集
         conn.ConnectionString = DB_CnStr()
 
@@ -192,9 +186,8 @@ Partial Public Class Form2
         adp = New OleDb.OleDbDataAdapter(cmd)
         adp.Fill(ds, "shuju")
 
-        Dim dt As New DataTable
+        Dim dt As DataTable
         dt = ds.Tables(0)
-        dr = dt.NewRow()
 
         ' The list shows the name Q1 and returns the key Q0, in ascending key order.
         ComboBox3.DataSource = dt

@@ -17,7 +17,7 @@ Partial Public Class Form2
         Dim bm As New OleDb.OleDbConnection()
         bm.ConnectionString = DB_CnStr()
         bm.Open()
-        Dim sQl As OleDb.OleDbCommand = New OleDb.OleDbCommand()
+        Dim sQl As OleDb.OleDbCommand
 
         Dim str1 As String
         str1 = "update jiangxiang set [q2]=" & SXid & " where [q0]=" & id & ""
@@ -308,7 +308,7 @@ Partial Public Class Form2
             Dim bm As New OleDb.OleDbConnection()
             bm.ConnectionString = DB_CnStr()
             bm.Open()
-            Dim sQl As OleDb.OleDbCommand = New OleDb.OleDbCommand()
+            Dim sQl As OleDb.OleDbCommand
 
             Dim str1 As String
             str1 = "update jiangxiang set [q11]=?"
@@ -380,7 +380,7 @@ Partial Public Class Form2
             Dim bm As New OleDb.OleDbConnection()
             bm.ConnectionString = DB_CnStr()
             bm.Open()
-            Dim sQl As OleDb.OleDbCommand = New OleDb.OleDbCommand()
+            Dim sQl As OleDb.OleDbCommand
 
             Dim str1 As String
             str1 = "update qnbase set [q2]=? where [q0]=1"
@@ -397,7 +397,7 @@ Partial Public Class Form2
             Dim bm As New OleDb.OleDbConnection()
             bm.ConnectionString = DB_CnStr()
             bm.Open()
-            Dim sQl As OleDb.OleDbCommand = New OleDb.OleDbCommand()
+            Dim sQl As OleDb.OleDbCommand
 
             '判断数据有效性
             Dim STR3 As String = Me.T4.Text
@@ -431,7 +431,7 @@ Partial Public Class Form2
             Dim bm As New OleDb.OleDbConnection()
             bm.ConnectionString = DB_CnStr()
             bm.Open()
-            Dim sQl As OleDb.OleDbCommand = New OleDb.OleDbCommand()
+            Dim sQl As OleDb.OleDbCommand
 
             '判断数据有效性
             Dim STR3 As String = Me.T5.Text
@@ -460,7 +460,7 @@ Partial Public Class Form2
             Dim bm As New OleDb.OleDbConnection()
             bm.ConnectionString = DB_CnStr()
             bm.Open()
-            Dim sQl As OleDb.OleDbCommand = New OleDb.OleDbCommand()
+            Dim sQl As OleDb.OleDbCommand
 
             '判断数据有效性
             Dim STR3 As String = Me.T6.Text
@@ -489,7 +489,7 @@ Partial Public Class Form2
             Dim bm As New OleDb.OleDbConnection()
             bm.ConnectionString = DB_CnStr()
             bm.Open()
-            Dim sQl As OleDb.OleDbCommand = New OleDb.OleDbCommand()
+            Dim sQl As OleDb.OleDbCommand
 
             '判断数据有效性
             Dim STR3 As String = Me.T7.Text

@@ -109,7 +109,7 @@ Partial Public Class Form2
         Dim cnData As New OleDbConnection
         cnData.ConnectionString = DB_CnStr()
         cnData.Open()
-        Dim dcUpdate As New OleDbCommand
+        Dim dcUpdate As OleDbCommand
         Dim StrUpdate As String
         ' Only the value is a parameter. The column name IdStr and the row key IdInt are joined
         ' into the SQL text. A Nothing NameStr is stored as an empty string.
@@ -131,7 +131,7 @@ Partial Public Class Form2
         Dim cnData As New OleDbConnection
         cnData.ConnectionString = DB_CnStr()
         cnData.Open()
-        Dim dcUpdate As New OleDbCommand
+        Dim dcUpdate As OleDbCommand
         Dim StrUpdate As String
         StrUpdate = "update jiangxiang set [q1]=? where [q0]=" & MyArray(1) & ""
         dcUpdate = New OleDbCommand(StrUpdate, cnData)
@@ -174,7 +174,7 @@ Partial Public Class Form2
 
     Public Sub KuaiJieJian()
         Dim cnData As New OleDbConnection
-        Dim Dmycom As New OleDbDataAdapter
+        Dim Dmycom As OleDbDataAdapter
         Dim Dmyrow As DataRow
         Dim MyData As DataSet = New DataSet
         cnData.ConnectionString = DB_CnStr()
@@ -184,7 +184,7 @@ Partial Public Class Form2
         CmmSend.CommandText = "select Q0,Q1 from jiangxiang order by Q0 asc"
         Dmycom = New OleDbDataAdapter(CmmSend)
         Dmycom.Fill(MyData, "shuju")
-        Dim MyDataTable As New DataTable
+        Dim MyDataTable As DataTable
         MyDataTable = MyData.Tables(0)
         ' A row with Q0 = 0 and a blank name is put first, so the list can show no prize.
         Dmyrow = MyDataTable.NewRow
@@ -223,7 +223,7 @@ Partial Public Class Form2
                 ' A fractional entry is rounded when it is converted to the Integer.
                 JxU2 = sender.text
             End If
-            Dim dcUpdate As New OleDbCommand
+            Dim dcUpdate As OleDbCommand
             Dim StrUpdate As String
             StrUpdate = "update jiangxiang set [q2]='" & JxU2 & "' where [q0]=" & MyArray(1) & ""
             dcUpdate = New OleDbCommand(StrUpdate, cnData)
@@ -282,7 +282,7 @@ Partial Public Class Form2
             Dim cnData As New OleDbConnection
             cnData.ConnectionString = DB_CnStr()
             cnData.Open()
-            Dim dcUpdate As New OleDbCommand
+            Dim dcUpdate As OleDbCommand
             Dim StrUpdate As String
             StrUpdate = "update jiangxiang set [q3]=? where [q0]=" & MyArray(1) & ""
             dcUpdate = New OleDbCommand(StrUpdate, cnData)

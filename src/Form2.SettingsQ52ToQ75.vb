@@ -33,7 +33,6 @@ Partial Public Class Form2
             ' as it is, so the change stops there. The row is written once by the nested call and
             ' once more here with the same value.
             Me.T54.Text = strT54
-            CB = New OleDbCommand()
             ' Only the row with q0 = 1 is updated. If that row is missing, the command changes
             ' nothing and raises no error.
             Dim Sstr As String = "update qnbase set [q54]=? where [q0]=1"
@@ -61,7 +60,6 @@ Partial Public Class Form2
                 strT55 = CInt(strT55)
             End If
             Me.T55.Text = strT55
-            CB = New OleDbCommand()
             Dim Sstr As String = "update qnbase set [q55]=? where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.Parameters.AddWithValue("?", Me.T55.Text)
@@ -87,7 +85,6 @@ Partial Public Class Form2
                 strT56 = CInt(strT56)
             End If
             Me.T56.Text = strT56
-            CB = New OleDbCommand()
             Dim Sstr As String = "update qnbase set [q56]=? where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.Parameters.AddWithValue("?", Me.T56.Text)
@@ -160,7 +157,6 @@ Partial Public Class Form2
             CN = New System.Data.OleDb.OleDbConnection()
             CN.ConnectionString = DB_CnStr()
             CN.Open()
-            CB = New OleDbCommand()
             ' The value is written into the SQL text itself, and it can only be "0" or "1".
             Sstr = "update qnbase set [q57]='" & T57s & "' where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
@@ -220,7 +216,6 @@ Partial Public Class Form2
                 strT59 = CInt(strT59)
             End If
             Me.T59.Text = strT59
-            CB = New OleDbCommand()
             Dim Sstr As String = "update qnbase set [q59]=? where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.Parameters.AddWithValue("?", Me.T59.Text)
@@ -246,7 +241,6 @@ Partial Public Class Form2
                 strT60 = CInt(strT60)
             End If
             Me.T60.Text = strT60
-            CB = New OleDbCommand()
             Dim Sstr As String = "update qnbase set [q60]=? where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.Parameters.AddWithValue("?", Me.T60.Text)
@@ -272,7 +266,6 @@ Partial Public Class Form2
                 strT61 = CInt(strT61)
             End If
             Me.T61.Text = strT61
-            CB = New OleDbCommand()
             Dim Sstr As String = "update qnbase set [q61]=? where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.Parameters.AddWithValue("?", Me.T61.Text)
@@ -298,7 +291,6 @@ Partial Public Class Form2
                 strT62 = CInt(strT62)
             End If
             Me.T62.Text = strT62
-            CB = New OleDbCommand()
             Dim Sstr As String = "update qnbase set [q62]=? where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.Parameters.AddWithValue("?", Me.T62.Text)
@@ -317,7 +309,6 @@ Partial Public Class Form2
             CN = New System.Data.OleDb.OleDbConnection()
             CN.ConnectionString = DB_CnStr()
             CN.Open()
-            CB = New OleDbCommand()
             Sstr = "update qnbase set [q63]='" & T63s & "' where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.ExecuteNonQuery()
@@ -365,7 +356,6 @@ Partial Public Class Form2
             If FontDialog1.Font.Underline Then strt64colors = strt64colors & ",1" Else strt64colors = strt64colors & ",0"
             If FontDialog1.Font.Strikeout Then strt64colors = strt64colors & ",1" Else strt64colors = strt64colors & ",0"
             Dim CB As OleDbCommand
-            CB = New OleDbCommand()
             Dim Sstr As String = "update qnbase set [q64]=? where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.Parameters.AddWithValue("?", strt64colors)
@@ -392,7 +382,6 @@ Partial Public Class Form2
                 strT65 = CInt(strT65)
             End If
             Me.T65.Text = strT65
-            CB = New OleDbCommand()
             Dim Sstr As String = "update qnbase set [q65]=? where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.Parameters.AddWithValue("?", Me.T65.Text)
@@ -418,7 +407,6 @@ Partial Public Class Form2
                 strT66 = CInt(strT66)
             End If
             Me.T66.Text = strT66
-            CB = New OleDbCommand()
             Dim Sstr As String = "update qnbase set [q66]=? where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.Parameters.AddWithValue("?", Me.T66.Text)
@@ -478,7 +466,6 @@ Partial Public Class Form2
                 strT68 = CInt(strT68)
             End If
             Me.T68.Text = strT68
-            CB = New OleDbCommand()
             Dim Sstr As String = "update qnbase set [q68]=? where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.Parameters.AddWithValue("?", Me.T68.Text)
@@ -504,7 +491,6 @@ Partial Public Class Form2
                 strT69 = CInt(strT69)
             End If
             Me.T69.Text = strT69
-            CB = New OleDbCommand()
             Dim Sstr As String = "update qnbase set [q69]=? where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.Parameters.AddWithValue("?", Me.T69.Text)
@@ -530,7 +516,6 @@ Partial Public Class Form2
                 strT70 = CInt(strT70)
             End If
             Me.T70.Text = strT70
-            CB = New OleDbCommand()
             Dim Sstr As String = "update qnbase set [q70]=? where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.Parameters.AddWithValue("?", Me.T70.Text)
@@ -556,7 +541,6 @@ Partial Public Class Form2
                 strT71 = CInt(strT71)
             End If
             Me.T71.Text = strT71
-            CB = New OleDbCommand()
             Dim Sstr As String = "update qnbase set [q71]=? where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.Parameters.AddWithValue("?", Me.T71.Text)
@@ -575,7 +559,6 @@ Partial Public Class Form2
             CN = New System.Data.OleDb.OleDbConnection()
             CN.ConnectionString = DB_CnStr()
             CN.Open()
-            CB = New OleDbCommand()
             Sstr = "update qnbase set [q72]='" & T72s & "' where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.ExecuteNonQuery()
@@ -593,7 +576,6 @@ Partial Public Class Form2
             CN = New System.Data.OleDb.OleDbConnection()
             CN.ConnectionString = DB_CnStr()
             CN.Open()
-            CB = New OleDbCommand()
             Sstr = "update qnbase set [q73]='" & T73s & "' where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.ExecuteNonQuery()
@@ -614,7 +596,6 @@ Partial Public Class Form2
             CN = New System.Data.OleDb.OleDbConnection()
             CN.ConnectionString = DB_CnStr()
             CN.Open()
-            CB = New OleDbCommand()
             Sstr = "update qnbase set [q74]='" & T74s & "' where [q0]=1"
             CB = New OleDbCommand(Sstr, CN)
             CB.ExecuteNonQuery()

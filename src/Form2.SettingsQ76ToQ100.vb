@@ -12,7 +12,7 @@ Partial Public Class Form2
         If T76.Checked = True Then m1 = "0" Else m1 = "1"
         Dim cn As New OleDbConnection ' 连接
         cn.ConnectionString = DB_CnStr() : cn.Open() ' 连接属性
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql2 As String
         sql2 = "update qnbase set [q76]='" & m1 & "' where [q0]=1"
         cm = New OleDbCommand(sql2, cn)
@@ -44,7 +44,7 @@ Partial Public Class Form2
         ' itself, so the nested call saves the same value and the chain stops. Typing "3.7"
         ' therefore leads to two writes of "4".
         T78.Text = m1
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         ' The value is written as quoted text, and T78.Text already holds the cleaned value here.
         sql1 = "update qnbase set [q78]='" & T78.Text & "' where [q0]=1"
@@ -68,7 +68,7 @@ Partial Public Class Form2
             m1 = CInt(m1)
         End If
         T79.Text = m1
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q79]='" & T79.Text & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -91,7 +91,7 @@ Partial Public Class Form2
             m1 = CInt(m1)
         End If
         T80.Text = m1
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q80]='" & T80.Text & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -114,7 +114,7 @@ Partial Public Class Form2
             m1 = CInt(m1)
         End If
         T81.Text = m1
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q81]='" & T81.Text & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -130,7 +130,7 @@ Partial Public Class Form2
         If T82.Checked = True Then m1 = "0" Else m1 = "1"
         Dim cn As New OleDbConnection ' 连接
         cn.ConnectionString = DB_CnStr() : cn.Open() ' 连接属性
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q82]='" & m1 & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -229,7 +229,7 @@ Partial Public Class Form2
             m1 = CInt(m1)
         End If
         T84.Text = m1
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q84]='" & T84.Text & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -252,7 +252,7 @@ Partial Public Class Form2
             m1 = CInt(m1)
         End If
         T85.Text = m1
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q85]='" & T85.Text & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -275,7 +275,7 @@ Partial Public Class Form2
             m1 = CInt(m1)
         End If
         T86.Text = m1
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q86]='" & T86.Text & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -298,7 +298,7 @@ Partial Public Class Form2
             m1 = CInt(m1)
         End If
         T87.Text = m1
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q87]='" & T87.Text & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -314,7 +314,7 @@ Partial Public Class Form2
         If T88.Checked = True Then m1 = "0" Else m1 = "1"
         Dim cn As New OleDbConnection ' 连接
         cn.ConnectionString = DB_CnStr() : cn.Open() ' 连接属性
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q88]='" & m1 & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -329,7 +329,7 @@ Partial Public Class Form2
         If Not isFirstPostBack Then Return
         Dim cn As New OleDbConnection ' 连接
         cn.ConnectionString = DB_CnStr() : cn.Open() ' 连接属性
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q89]=? where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -391,7 +391,7 @@ Partial Public Class Form2
             Else
                 d2 = d2 & ",0"
             End If
-            Dim cm As New OleDbCommand ' 命令
+            Dim cm As OleDbCommand ' 命令
             Dim sql2 As String
             sql2 = "update qnbase set [q90]=? where [q0]=1"
             cm = New OleDbCommand(sql2, cn)
@@ -440,7 +440,7 @@ Partial Public Class Form2
             Else
                 d2 = d2 & ",0"
             End If
-            Dim cm As New OleDbCommand ' 命令
+            Dim cm As OleDbCommand ' 命令
             Dim sql2 As String
             sql2 = "update qnbase set [q94]=? where [q0]=1"
             cm = New OleDbCommand(sql2, cn)
@@ -466,7 +466,7 @@ Partial Public Class Form2
             m1 = CInt(m1)
         End If
         T91.Text = m1
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q91]='" & T91.Text & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -489,7 +489,7 @@ Partial Public Class Form2
             m1 = CInt(m1)
         End If
         T92.Text = m1
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q92]='" & T92.Text & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -505,7 +505,7 @@ Partial Public Class Form2
         If T93.Checked = True Then m1 = "0" Else m1 = "1"
         Dim cn As New OleDbConnection ' 连接
         cn.ConnectionString = DB_CnStr() : cn.Open() ' 连接属性
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q93]='" & m1 & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -528,7 +528,7 @@ Partial Public Class Form2
             m1 = CInt(m1)
         End If
         T95.Text = m1
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q95]='" & T95.Text & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -551,7 +551,7 @@ Partial Public Class Form2
             m1 = CInt(m1)
         End If
         T96.Text = m1
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q96]='" & T96.Text & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -567,7 +567,7 @@ Partial Public Class Form2
         If T97.Checked = True Then m1 = "0" Else m1 = "1"
         Dim cn As New OleDbConnection ' 连接
         cn.ConnectionString = DB_CnStr() : cn.Open() ' 连接属性
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q97]='" & m1 & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -590,7 +590,7 @@ Partial Public Class Form2
             m1 = CInt(m1)
         End If
         T99.Text = m1
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q99]='" & T99.Text & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)
@@ -613,7 +613,7 @@ Partial Public Class Form2
             m1 = CInt(m1)
         End If
         T100.Text = m1
-        Dim cm As New OleDbCommand ' 命令
+        Dim cm As OleDbCommand ' 命令
         Dim sql1 As String
         sql1 = "update qnbase set [q100]='" & T100.Text & "' where [q0]=1"
         cm = New OleDbCommand(sql1, cn)

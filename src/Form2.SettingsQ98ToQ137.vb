@@ -30,7 +30,7 @@ Partial Public Class Form2
         ' call reaches its UPDATE. The nested call sees text that is already normalised and stores
         ' the same value.
         T101.Text = TS
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         ' The value goes in as a quoted string, so q101 receives text: digits with an optional
         ' minus sign, or an empty string.
@@ -56,7 +56,7 @@ Partial Public Class Form2
             End If
         End If
         T102.Text = TS
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q102]='" & T102.Text & "' where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -69,7 +69,7 @@ Partial Public Class Form2
         Dim conn As New OleDb.OleDbConnection
         conn.ConnectionString = DB_CnStr()
         conn.Open()
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q98]=? where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -85,7 +85,7 @@ Partial Public Class Form2
         Dim conn As New OleDb.OleDbConnection
         conn.ConnectionString = DB_CnStr()
         conn.Open()
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q103]=? where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -109,7 +109,7 @@ Partial Public Class Form2
         Dim conn As New OleDb.OleDbConnection
         conn.ConnectionString = DB_CnStr()
         conn.Open()
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         ' SelectedValue is joined in unquoted, so q0 is compared as a number and a row must be
         ' selected. With SelectedValue Nothing, the statement ends after "=" and ExecuteNonQuery
@@ -137,7 +137,7 @@ Partial Public Class Form2
         Dim conn As New OleDb.OleDbConnection
         conn.ConnectionString = DB_CnStr()
         conn.Open()
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q104]='" & T & "' where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -158,7 +158,7 @@ Partial Public Class Form2
         Dim conn As New OleDb.OleDbConnection
         conn.ConnectionString = DB_CnStr()
         conn.Open()
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q105]='" & T & "' where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -178,7 +178,7 @@ Partial Public Class Form2
         Dim conn As New OleDb.OleDbConnection
         conn.ConnectionString = DB_CnStr()
         conn.Open()
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q106]='" & T & "' where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -199,7 +199,7 @@ Partial Public Class Form2
         Dim conn As New OleDb.OleDbConnection
         conn.ConnectionString = DB_CnStr()
         conn.Open()
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q107]='" & T & "' where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -219,7 +219,7 @@ Partial Public Class Form2
         Dim conn As New OleDb.OleDbConnection
         conn.ConnectionString = DB_CnStr()
         conn.Open()
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q121]='" & T & "' where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -291,7 +291,7 @@ Partial Public Class Form2
             End If
         End If
         T123.Text = TS
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q123]='" & T123.Text & "' where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -315,7 +315,7 @@ Partial Public Class Form2
             End If
         End If
         T124.Text = TS
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q124]='" & T124.Text & "' where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -339,7 +339,7 @@ Partial Public Class Form2
             End If
         End If
         T125.Text = TS
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q125]='" & T125.Text & "' where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -370,7 +370,7 @@ Partial Public Class Form2
 
         End If
         T126.Text = TS
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q126]='" & T126.Text & "' where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -418,7 +418,7 @@ Partial Public Class Form2
         Dim conn As New OleDb.OleDbConnection
         conn.ConnectionString = DB_CnStr()
         conn.Open()
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         ' No WHERE clause, so every prize row in jiangxiang gets q5 overwritten with its own q4.
         ' For example, a row with q4=10 and q5=3 ends with q5=10.
@@ -441,7 +441,7 @@ Partial Public Class Form2
         Dim conn As New OleDb.OleDbConnection
         conn.ConnectionString = DB_CnStr()
         conn.Open()
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q127]='" & T & "' where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -461,7 +461,7 @@ Partial Public Class Form2
         Dim conn As New OleDb.OleDbConnection
         conn.ConnectionString = DB_CnStr()
         conn.Open()
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q128]='" & T & "' where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -485,7 +485,7 @@ Partial Public Class Form2
             End If
         End If
         T131.Text = TS
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q131]='" & T131.Text & "' where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -509,7 +509,7 @@ Partial Public Class Form2
             End If
         End If
         T132.Text = TS
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q132]='" & T132.Text & "' where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -526,7 +526,7 @@ Partial Public Class Form2
         Dim conn As New OleDb.OleDbConnection
         conn.ConnectionString = DB_CnStr()
         conn.Open()
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q133]='" & T133.Value & "' where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -540,7 +540,7 @@ Partial Public Class Form2
         Dim conn As New OleDb.OleDbConnection
         conn.ConnectionString = DB_CnStr()
         conn.Open()
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q134]=? where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -553,7 +553,7 @@ Partial Public Class Form2
         Dim conn As New OleDb.OleDbConnection
         conn.ConnectionString = DB_CnStr()
         conn.Open()
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q135]=? where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
@@ -566,7 +566,7 @@ Partial Public Class Form2
         Dim conn As New OleDb.OleDbConnection
         conn.ConnectionString = DB_CnStr()
         conn.Open()
-        Dim myCom As New OleDb.OleDbCommand
+        Dim myCom As OleDb.OleDbCommand
         Dim strSQLA As String
         strSQLA = "update qnbase set [q136]=? where [q0]=1"
         myCom = New OleDb.OleDbCommand(strSQLA, conn)
