@@ -63,7 +63,7 @@ Partial Public Class Form2
             Else
                 Tt.Text = rs.Item("Q1")
             End If
-            Tt.Width = "120"
+            Tt.Width = 120
             ' Rows are 30 px apart and start at y = 30, so the third row sits at y = 90.
             Tt.Location = New Point(70, 30 * Num)
             AddHandler Tt.TextChanged, AddressOf JX1_TextChanged
@@ -81,7 +81,7 @@ Partial Public Class Form2
             ' Overwrites the stored order Q2 with the row's position in Q0 order, 1 to n. This
             ' runs on every load, so gaps left by deleted rows close up.
             JiangXiangSX(rs.Item("Q0"), Num)
-            TT2.Width = "40"
+            TT2.Width = 40
             TT2.Location = New Point(15, 30 * Num)
             AddHandler TT2.TextChanged, AddressOf JX2_TextChanged
             AddHandler TT2.GotFocus, AddressOf JX2_GotFocus
@@ -90,8 +90,8 @@ Partial Public Class Form2
 #Region "第三个按钮"
             Bx1.Name = "JX3_" & rs.Item("Q0")
             Bx1.Text = "声"
-            Bx1.Width = "25"
-            Bx1.Height = "25"
+            Bx1.Width = 25
+            Bx1.Height = 25
             ToolTip1.SetToolTip(Bx1, rs.Item("Q3").ToString())
             Bx1.Location = New Point(205, 30 * Num)
             AddHandler Bx1.Click, AddressOf JX3_click
@@ -104,7 +104,7 @@ Partial Public Class Form2
             Else
                 Tt3.Text = rs.Item("Q4")
             End If
-            Tt3.Width = "40"
+            Tt3.Width = 40
             Tt3.Location = New Point(245, 30 * Num)
             AddHandler Tt3.TextChanged, AddressOf JX4_TextChanged
 #End Region
@@ -116,7 +116,7 @@ Partial Public Class Form2
             Else
                 Tt4.Text = rs.Item("Q5")
             End If
-            Tt4.Width = "40"
+            Tt4.Width = 40
             ' In probability mode the JX4 box holds the weight Q4 and is editable. In any other
             ' mode it is disabled and shows the count Q5 instead.
             If T16.Text = "按概率出奖" Then
@@ -142,7 +142,7 @@ Partial Public Class Form2
                 Tt5.Text = "0%"
             End If
             Tt5.Enabled = False
-            Tt5.Width = "42"
+            Tt5.Width = 42
             Tt5.Location = New Point(298, 30 * Num)
             AddHandler Tt5.TextChanged, AddressOf JX6_TextChanged
 #End Region
@@ -184,8 +184,8 @@ Partial Public Class Form2
 #Region "第七个按钮"
             bx2.Name = "JXDel_" & rs.Item("Q0")
             bx2.Text = "删"
-            bx2.Width = "25"
-            bx2.Height = "25"
+            bx2.Width = 25
+            bx2.Height = 25
             bx2.Location = New Point(450, 30 * Num)
             AddHandler bx2.Click, AddressOf JXDel_click
 #End Region
